@@ -1,0 +1,50 @@
+Partial Class Form1
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents MenuStrip1 As System.Windows.Forms.MenuStrip
+    Friend WithEvents FileToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ExitToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ViewToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents T1FMsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents T2FMsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStrip1 As System.Windows.Forms.ToolStrip
+    Friend WithEvents lblStatus As System.Windows.Forms.ToolStripLabel
+    Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents lblShowing As System.Windows.Forms.ToolStripLabel
+    Friend WithEvents ToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents EditToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SelectAllToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents WebToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ThiefMissionscomToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ThroughTheLookingGlassToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ThiefTheCircleToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TheKeepOfMetalAndGoldToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TabControl1 As System.Windows.Forms.TabControl
+    Friend WithEvents tabFiles As System.Windows.Forms.TabPage
+    Friend WithEvents DataGridView1 As System.Windows.Forms.DataGridView
+    Friend WithEvents tabBrowser As System.Windows.Forms.TabPage
+    Friend WithEvents tabDownload As System.Windows.Forms.TabPage
+    Friend WithEvents WebBrowser1 As System.Windows.Forms.WebBrowser
+    Friend WithEvents HelpToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AboutToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TheSouthQuarterToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents EidosForumsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SetupToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SynchronizeFileListToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ContextMenuStrip1 As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents GetMissionInformationToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents OpenSelectedMissionZipFileToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents lblSettings As System.Windows.Forms.ToolStripLabel
+    Friend WithEvents MoveSelectedMissionFilesToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DeleteSelectedMissionFilesToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ViewImagesInMissionFileToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents BrowseMultiMediaInMissionFileToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ShadowDarkKeepToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DownloadTabSplitContainer1 As System.Windows.Forms.SplitContainer
+    Friend WithEvents chkKeepOfMetalAndGold As System.Windows.Forms.CheckBox
+    Friend WithEvents chkShadowDarkKeep As System.Windows.Forms.CheckBox
+    Friend WithEvents btnLinksFind As System.Windows.Forms.Button
+    Friend WithEvents txtLinksFind As System.Windows.Forms.TextBox
+    Friend WithEvents btnShowMissions As System.Windows.Forms.Button
+    Friend WithEvents chkCheapThiefMissions As System.Windows.Forms.CheckBox
+End Class

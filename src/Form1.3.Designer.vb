@@ -1,0 +1,50 @@
+Partial Class Form1
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents chkThiefTheCircle As System.Windows.Forms.CheckBox
+    Friend WithEvents DataGridView2 As System.Windows.Forms.DataGridView
+    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Friend WithEvents T3FMsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SaveListAsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CheckForNewerVersionToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MakeADonationToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tabPlay As System.Windows.Forms.TabPage
+    Friend WithEvents DataGridView3 As System.Windows.Forms.DataGridView
+    Friend WithEvents colIcon As System.Windows.Forms.DataGridViewImageColumn
+    Friend WithEvents colGame As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colName As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colGamePath As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colTimesPlayed As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents SS2FMsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents txtFilter As System.Windows.Forms.ToolStripTextBox
+    Friend WithEvents lblFilter As System.Windows.Forms.ToolStripLabel
+    Friend WithEvents SplitContainer1 As System.Windows.Forms.SplitContainer
+    Friend WithEvents cboPatch As System.Windows.Forms.ToolStripComboBox
+    Friend WithEvents InstallMissionToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ContextMenuStrip2 As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents UninstallMissionToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents itmPlayMission As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ShadowSpawnPageToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ThiefDarkFateToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Thief3ToolsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Thief3ToolsMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents itmT3SetGameResolution As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SystemShock2ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents itmSS2InstallDdfix As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Thief1ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents itmT1InstallDDFix As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Thief2ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents itmT2InstallDDFix As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents itmSS2GameScreenResolution As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents itmSS2FullScreenMenu As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents itmT1GameScreenResolution As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents itmT1FullScreenMenu As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents itmT2GameScreenResolution As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents itmT2FullScreenMenu As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents itmT3EditGameSettings As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btnExecute As System.Windows.Forms.ToolStripSplitButton
+    Friend WithEvents itmMaxCashT1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents itmMaxCashT2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents itmDebugLoggingEnabled As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents LanguageFileToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+End Class
