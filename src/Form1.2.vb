@@ -21,6 +21,19 @@ Partial Public Class Form1
 
     Private WithEvents LongRunProc As frmLongRunningProcess
 
+    Private Enum LoadSettingsModes
+        Check
+        Config
+    End Enum
+    Private Enum UninstallModes
+        DeleteAllFilesAndFolders
+        DeleteAllFilesButSave
+        ArchiveSavesAndDeleteAllOther
+    End Enum
+    Private Delegate Sub LoadFMLinksGridDelegate()
+    Private Delegate Sub LoadFMFilesGridDelegate()
+    Private Delegate Sub UpdateExecuteButtonDelegate()
+
     'CellValueChange in DGV1 commits value to MDB
 
 
@@ -61,9 +74,9 @@ Partial Public Class Form1
         Select Case e
             Case frmLongRunningProcess.Proc.GetWebLinks
                 LoadFMLinksGrid()
-            Case frmLongRunningProcess.Proc.SynchFiles
+            Case frmLongRunningProcess.Proc.SynchronizeDirs
                 LoadFMFilesGrid()
-            Case frmLongRunningProcess.Proc.InstallMission
+            Case frmLongRunningProcess.Proc.UnzipMissionFile
                 MsgBox("Mission has been successfully installed.", MsgBoxStyle.Information)
         End Select
     End Sub
@@ -578,6 +591,37 @@ Partial Public Class Form1
                 lblShowing.Text = ""
                 DataGridView3_SelectionChanged(sender, Nothing)
         End Select
+    End Sub
+
+    Private Sub ExitToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExitToolStripMenuItem.Click
+        Me.Close()
+    End Sub
+
+    Private Sub LanguageFileToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LanguageFileToolStripMenuItem.Click
+        Try
+            Process.Start(My.Application.Info.DirectoryPath & "\Languages.txt")
+        Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
+        End Try
+    End Sub
+
+    Private Sub itmDebugLoggingEnabled_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles itmDebugLoggingEnabled.Click
+        LoggingEnabled = itmDebugLoggingEnabled.Checked
+    End Sub
+
+    ''' <summary>
+    ''' Stores the check mark as MAX_CASH_T1 or MAX_CASH_T2, which Form1_Load reads back.
+    ''' </summary>
+    Private Sub itmMaxCash_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles itmMaxCashT1.Click, itmMaxCashT2.Click
+        Dim DataType As String = IIf(sender Is itmMaxCashT1, "MAX_CASH_T1", "MAX_CASH_T2")
+        For Each sqlStr As String In New String() {"DELETE FROM TFMMSetup WHERE DataType = ?", "INSERT INTO TFMMSetup (DataType, Data) VALUES (?, ?)"}
+            Dim cmd As New OleDbCommand(sqlStr, MDBConn)
+            cmd.Parameters.AddWithValue("@DataType", DataType)
+            If sqlStr.StartsWith("INSERT") Then cmd.Parameters.AddWithValue("@Data", sender.Checked.ToString)
+            MDBConn.Open()
+            cmd.ExecuteNonQuery()
+            MDBConn.Close()
+        Next
     End Sub
 
     Private Sub AboutToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AboutToolStripMenuItem.Click

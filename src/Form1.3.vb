@@ -399,9 +399,9 @@ NewIteration:
                     Dim dir As String = TARGETDIR & "\" & DataGridView1.SelectedRows(0).Cells(My.Resources.strFilename).Value.ToString.Replace(".zip", "")
                     If Directory.Exists(dir) Then
                         If MsgBox("Game is already installed. Do you want to delete and re-install?", MsgBoxStyle.YesNo + MsgBoxStyle.Question) = MsgBoxResult.No Then Exit Sub
-                        ' An existing folder is passed to UninstallGame with RetainSaves before it
-                        ' is recreated.
-                        UninstallGame(dir, UninstallModes.RetainSaves)
+                        ' An existing folder is passed to UninstallGame with DeleteAllFilesButSave
+                        ' before it is recreated.
+                        UninstallGame(dir, UninstallModes.DeleteAllFilesButSave)
                     End If
                     ' CreateDirectory does nothing if the folder already exists.
                     Directory.CreateDirectory(dir)
@@ -410,7 +410,7 @@ NewIteration:
                     ' installed.
                     WriteTFFM_InfoFile(dir, CStr(DataGridView1.SelectedRows(0).Cells("Mission Name").Value), CStr(DataGridView1.SelectedRows(0).Cells("Thief Version").Value), "0")
 
-                    InstallGame(dir, source, gamepath)
+                    LongRunProc = InstallGame(dir, source, gamepath)
                 End If
             End If
         End If

@@ -416,7 +416,7 @@ Partial Public Class Form1
         If rtrn <> MsgBoxResult.Yes Then
             Exit Sub
         Else
-            UninstallGame(DataGridView3.SelectedRows(0).Cells("colGamePath").Value, UninstallModes.ArchiveSaves)
+            UninstallGame(DataGridView3.SelectedRows(0).Cells("colGamePath").Value, UninstallModes.ArchiveSavesAndDeleteAllOther)
             ' The tab handler is reused with Nothing arguments to refresh the list, so it must
             ' accept them.
             TabControl1_SelectedIndexChanged(Nothing, Nothing)

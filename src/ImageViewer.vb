@@ -86,10 +86,10 @@ Public Class ImageViewer
         End If
 
         Dim TargetPath As String = Path.GetFullPath(Path.Combine(ImgDir, EntryName))
-        ' The trailing "\" keeps a sibling such as "foo.zip Images2" from passing the prefix test.
-        ' An entry ending in a separator resolves to ImgDir itself, fails the test, and is
+        ' The trailing separator keeps a sibling such as "foo.zip Images2" from passing the prefix
+        ' test. An entry ending in a separator resolves to ImgDir itself, fails the test, and is
         ' skipped.
-        If Not TargetPath.StartsWith(Path.GetFullPath(ImgDir).TrimEnd("\"c) & "\", StringComparison.OrdinalIgnoreCase) Then Exit Sub
+        If Not TargetPath.StartsWith(Path.GetFullPath(ImgDir & "\"), StringComparison.OrdinalIgnoreCase) Then Exit Sub
 
         Dim ExtractingFileStream As New FileStream(TargetPath, FileMode.OpenOrCreate, FileAccess.Write)
         Dim FileStream As IO.Stream = zf.GetInputStream(ze)

@@ -40,6 +40,7 @@ Partial Class dlgSetup
         Me.btnSetGameDir = New System.Windows.Forms.Button()
         Me.lblTargetGameDir = New System.Windows.Forms.Label()
         Me.btnClearAllSettings = New System.Windows.Forms.Button()
+        Me.btnCompactAndRepair = New System.Windows.Forms.Button()
         Me.chkT3Affinity = New System.Windows.Forms.CheckBox()
         Me.grpSettings.SuspendLayout()
         Me.GroupBox1.SuspendLayout()
@@ -230,6 +231,15 @@ Partial Class dlgSetup
         Me.btnClearAllSettings.Text = "Clear All Settings"
         Me.btnClearAllSettings.UseVisualStyleBackColor = True
         '
+        'btnCompactAndRepair
+        '
+        Me.btnCompactAndRepair.Location = New System.Drawing.Point(12, 395)
+        Me.btnCompactAndRepair.Name = "btnCompactAndRepair"
+        Me.btnCompactAndRepair.Size = New System.Drawing.Size(160, 23)
+        Me.btnCompactAndRepair.TabIndex = 11
+        Me.btnCompactAndRepair.Text = "Compact and Repair Database"
+        Me.btnCompactAndRepair.UseVisualStyleBackColor = True
+        '
         'chkT3Affinity
         '
         Me.chkT3Affinity.AutoSize = True
@@ -244,7 +254,8 @@ Partial Class dlgSetup
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.ClientSize = New System.Drawing.Size(435, 401)
+        Me.ClientSize = New System.Drawing.Size(435, 430)
+        Me.Controls.Add(Me.btnCompactAndRepair)
         Me.Controls.Add(Me.chkT3Affinity)
         Me.Controls.Add(Me.btnClearAllSettings)
         Me.Controls.Add(Me.GroupBox2)
@@ -282,6 +293,7 @@ Partial Class dlgSetup
     Friend WithEvents btnSetGameDir As System.Windows.Forms.Button
     Friend WithEvents lblTargetGameDir As System.Windows.Forms.Label
     Friend WithEvents btnClearAllSettings As System.Windows.Forms.Button
+    Friend WithEvents btnCompactAndRepair As System.Windows.Forms.Button
     Friend WithEvents btnMultiAdd As System.Windows.Forms.Button
     Friend WithEvents btnRemoveGameExe As System.Windows.Forms.Button
     Friend WithEvents chkT3Affinity As System.Windows.Forms.CheckBox

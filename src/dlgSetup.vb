@@ -149,7 +149,7 @@ skipgame:
         MsgBox("Database has been reset.", MsgBoxStyle.Information)
     End Sub
 
-    Private Sub btnCompactAndRepair_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnCompactAndRepair_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCompactAndRepair.Click
         mdb.CompactAndRepair()
     End Sub
 

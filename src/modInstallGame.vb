@@ -6,7 +6,7 @@ Module modInstallGame
     Private alDirsToDelete As ArrayList
     Private chosenLanguage As String = ""
 
-    Public Sub InstallGame(ByVal targetGameDir As String, ByVal FMFullPath As String, ByVal GameDir As String)
+    Public Function InstallGame(ByVal targetGameDir As String, ByVal FMFullPath As String, ByVal GameDir As String) As frmLongRunningProcess
 
         'FMFullPath is the full path to the FM to be installed.
         'TargetGameDir is where it will be installed
@@ -14,9 +14,9 @@ Module modInstallGame
 
         Dim fmDir As DirectoryInfo = New FileInfo(GameDir).Directory
         If GameDir.ToLower.EndsWith("t3.exe") Then fmDir = fmDir.Parent 'for T3
-        Dim frmLongRunningProcess As frmLongRunningProcess = New frmLongRunningProcess(Thief_Fan_Mission_Manager.frmLongRunningProcess.Proc.UnzipMissionFile, New ArrayList(New Object() {FMFullPath, targetGameDir, fmDir}))
+        Return New frmLongRunningProcess(Thief_Fan_Mission_Manager.frmLongRunningProcess.Proc.UnzipMissionFile, New ArrayList(New Object() {FMFullPath, targetGameDir, fmDir}))
 
-    End Sub
+    End Function
 
     Public Sub CheckForAlternateLanguages(ByVal targetGameDir As String)
 
