@@ -281,16 +281,19 @@ Partial Public Class Form1
             .Name = "Download URL"
             .HeaderText = "Download URL"
             .DataPropertyName = "Download URL"
-            .ActiveLinkColor = Color.White
-            .LinkBehavior = LinkBehavior.SystemDefault
-            .LinkColor = Color.Blue
-            .TrackVisitedState = True
-            .VisitedLinkColor = Color.YellowGreen
         End With
 
         Try
             DataGridView2.Columns.Remove("Download URL")
             DataGridView2.Columns.Add(LinkColumn)
+            ' The link colours are set once the column is in the grid, which Mono needs.
+            With LinkColumn
+                .ActiveLinkColor = Color.White
+                .LinkBehavior = LinkBehavior.SystemDefault
+                .LinkColor = Color.Blue
+                .TrackVisitedState = True
+                .VisitedLinkColor = Color.YellowGreen
+            End With
         Catch
 
         End Try

@@ -10,3 +10,4 @@ Imports System.Runtime.InteropServices
 
 <Assembly: AssemblyVersion("3.0.0.0")>
 <Assembly: AssemblyFileVersion("3.0.0.0")>
+<Assembly: System.Runtime.CompilerServices.InternalsVisibleTo("Tests")>
