@@ -315,6 +315,9 @@ Partial Public Class Form1
         FMDV = New DataView(FMDT)
 
         With DataGridView1
+            ' Mono commits the open edit of an unchanged cell when the source is replaced; the
+            ' edit is cancelled first so that no write-back of the old row follows.
+            .CancelEdit()
             .DataSource = FMDV
             .Columns("ID").Visible = False
             ' Only these two columns are editable, and they are the ones DGV1CellValueChanged
