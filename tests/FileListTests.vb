@@ -63,4 +63,104 @@ Public Class FileListTests
         Assert.Equal("The 'Bank", main.DataGridView1.Rows(0).Cells("Mission Name").Value)
     End Sub
 
+    <Fact>
+    Public Sub FilterViewMenusSelectAllAndCellEdits_WorkOnTheGrid()
+        Dim scratch As String = Fresh()
+        Sql("INSERT INTO FMFiles (Filename, Directory, [Mission Name], [Thief Version]) VALUES ('bank.zip', ?, 'The Bank', 'T2'), ('keep.zip', ?, 'Keep 50%', 'T1')", scratch, scratch)
+        Dim main As Form1 = StartWith(scratch)
+
+        main.txtFilter.Text = "bank"
+        Assert.Equal(1, main.DataGridView1.RowCount)
+        main.txtFilter.Text = "50%"
+        Assert.Equal("keep.zip", main.DataGridView1.Rows(0).Cells("Filename").Value)
+        main.txtFilter.Text = ""
+        main.T1FMsToolStripMenuItem.PerformClick()
+        Assert.Equal(1, main.DataGridView1.RowCount)
+        Assert.Equal("T1", main.DataGridView1.Rows(0).Cells("Thief Version").Value)
+        main.T2FMsToolStripMenuItem.PerformClick()
+        Assert.Equal(2, main.DataGridView1.RowCount)
+        main.SelectAllToolStripMenuItem.PerformClick()
+        Assert.Equal(2, main.DataGridView1.SelectedRows.Count)
+
+        main.DataGridView1.Rows(0).Cells("Mission Name").Value = "O'Brien's Bank"
+        main.DataGridView1.Rows(0).Cells("Thief Version").Value = "T1"
+        Settle()
+        Dim row As DataRow = Sql("SELECT [Mission Name], [Thief Version] FROM FMFiles WHERE Filename = 'bank.zip'").Rows(0)
+        Assert.Equal({"O'Brien's Bank", "T1"}, {row(0), row(1)})
+    End Sub
+
+    <Fact>
+    Public Sub MoveAndDeleteSelectedMissionFiles_MoveOrEraseFileAndRow()
+        Dim scratch As String = Fresh()
+        Dim target As String = Path.Combine(scratch, "moved")
+        Directory.CreateDirectory(target)
+        MakeZip(Path.Combine(scratch, "a.zip"), "a.txt", "a")
+        MakeZip(Path.Combine(scratch, "b.zip"), "b.txt", "b")
+        Dim main As Form1 = StartWith(scratch, "a.zip", "b.zip")
+
+        main.DataGridView1.ClearSelection()
+        main.DataGridView1.Rows(0).Selected = True
+        Answer(target)
+        main.MoveSelectedMissionFilesToolStripMenuItem.PerformClick()
+        Settle()
+        Assert.True(File.Exists(Path.Combine(target, "a.zip")))
+        Assert.Equal(target, Scalar("SELECT Directory FROM FMFiles WHERE Filename = 'a.zip'"))
+        Assert.Equal(target, main.DataGridView1.Rows(0).Cells("Directory").Value)
+
+        main.DataGridView1.ClearSelection()
+        main.DataGridView1.Rows(1).Selected = True
+        Answer("Yes")
+        main.DeleteSelectedMissionFilesToolStripMenuItem.PerformClick()
+        Settle()
+        Assert.False(File.Exists(Path.Combine(scratch, "b.zip")))
+        Assert.Equal(0L, Scalar("SELECT COUNT(*) FROM FMFiles WHERE Filename = 'b.zip'"))
+        Assert.Equal(1, main.DataGridView1.RowCount)
+    End Sub
+
+    <Fact>
+    Public Sub OpenSelectedMissionFile_NeedsOneRowAndHandsThePathToTheShell()
+        Dim scratch As String = Fresh()
+        MakeZip(Path.Combine(scratch, "a.zip"), "a.txt", "a")
+        Dim main As Form1 = StartWith(scratch, "a.zip", "b.zip")
+
+        main.SelectAllToolStripMenuItem.PerformClick()
+        Answer("OK")
+        main.OpenSelectedMissionZipFileToolStripMenuItem.PerformClick()
+        Settle()
+        Assert.Equal("Select a single Mission file to open.", Messages.Last)
+
+        ' Mono's shell execute runs no handler for a document: an existing file is refused with
+        ' "Access denied", a missing one is not found, and the program shows what it said.
+        For Each row As Integer In {0, 1}
+            main.DataGridView1.ClearSelection()
+            main.DataGridView1.Rows(row).Selected = True
+            Answer("OK")
+            main.OpenSelectedMissionZipFileToolStripMenuItem.PerformClick()
+            Settle()
+        Next
+        Assert.Equal({"Access denied", "Cannot find the specified file"}, Messages.Skip(1))
+    End Sub
+
+    <Fact>
+    Public Sub SaveListAs_WritesCsvAndHtmlOfFilesAndDownloadTabs()
+        Dim scratch As String = Fresh()
+        Sql("INSERT INTO FMLinks ([Mission Name], [Download URL], [Web Site]) VALUES ('Lost', 'http://www.thiefmissions.com/info.cgi?m=lost', 'Cheap Thief Missions')")
+        Dim main As Form1 = StartWith(scratch, "a.zip")
+
+        Answer(Path.Combine(scratch, "files.csv"), "OK")
+        main.SaveListAsToolStripMenuItem.PerformClick()
+        Settle()
+        Dim csv() As String = File.ReadAllLines(Path.Combine(scratch, "files.csv"))
+        Assert.Equal("""Filename"",""FileSize (MB)"",""Directory"",""Mission Name"",""Thief Version"",""File Status""", csv(0))
+        Assert.Equal("""a.zip"","""",""" & scratch & ""","""","""",""""", csv(1))
+
+        main.TabControl1.SelectedIndex = 2
+        Answer(Path.Combine(scratch, "links.html"), "OK")
+        main.SaveListAsToolStripMenuItem.PerformClick()
+        Settle()
+        Dim html As String = File.ReadAllText(Path.Combine(scratch, "links.html"))
+        Assert.Contains("<TD>Lost</TD>", html)
+        Assert.Contains("<TD><A HREF=""http://www.thiefmissions.com/info.cgi?m=lost"">http://www.thiefmissions.com/info.cgi?m=lost</A></TD>", html)
+    End Sub
+
 End Class

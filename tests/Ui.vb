@@ -182,9 +182,8 @@ Public Module Ui
             Dim fields As Func(Of String, Object) = Function(name) chooser.GetType().GetField(name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.FlattenHierarchy).GetValue(chooser)
             If TypeOf chooser Is FolderBrowserDialog Then
                 If CStr(item) = "Cancel" Then ClickLater(dialog, fields("cancelButton")) : Exit Sub
-                Dim tree As Object = fields("folderBrowserTreeView")
-                tree.GetType().GetProperty("SelectedPath").SetValue(tree, CStr(item))
-                ClickLater(dialog, fields("okButton"))
+                GetType(FolderBrowserDialog).GetField("selectedPath", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(chooser, CStr(item))
+                dialog.BeginInvoke(New Action(Sub() dialog.DialogResult = DialogResult.OK))
             Else
                 Dim baseFields As Func(Of String, Object) = Function(name) GetType(FileDialog).GetField(name, BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(chooser)
                 If CStr(item) = "Cancel" Then ClickLater(dialog, baseFields("cancelButton")) : Exit Sub
