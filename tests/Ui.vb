@@ -15,7 +15,7 @@ Public Module Ui
     Public ReadOnly Messages As New List(Of String)
     Public ReadOnly Unexpected As New List(Of String)
     Private ReadOnly Answers As New Queue(Of Object)
-    Private ReadOnly Handled As New HashSet(Of Form)
+    Private ReadOnly Handled As New Dictionary(Of Form, DateTime)
     Private WithEvents Answerer As System.Windows.Forms.Timer
 
     ''' <summary>
@@ -37,6 +37,9 @@ Public Module Ui
         Directory.CreateDirectory(scratch)
         If Answerer Is Nothing Then
             AddHandler Application.ThreadException, Sub(s, ev) Unexpected.Add(ev.Exception.ToString)
+            ' The last test's windows are left to the finalizers, which Mono's drawing cannot serve
+            ' once the display is gone.
+            AddHandler AppDomain.CurrentDomain.DomainUnload, Sub() NoFinalizers(Application.OpenForms.Cast(Of Control))
             Answerer = New System.Windows.Forms.Timer With {.Interval = 50}
             Answerer.Start()
         End If
@@ -134,6 +137,16 @@ Public Module Ui
     End Function
 
     ''' <summary>
+    ''' Where the web sites' stand-in finds the file it serves for the URL (its folder made).
+    ''' </summary>
+    Public Function WebPath(ByVal url As String) As String
+        Dim address As New Uri(url)
+        Dim file As String = Path.Combine(Environment.GetEnvironmentVariable("TFMM_WEB_DIR"), address.Host.ToLower, address.AbsolutePath.TrimStart("/"c))
+        Directory.CreateDirectory(Path.GetDirectoryName(file))
+        Return file
+    End Function
+
+    ''' <summary>
     ''' A zip holding the given entries, each name followed by its text.
     ''' </summary>
     Public Function MakeZip(ByVal zipPath As String, ParamArray entries() As String) As String
@@ -156,9 +169,19 @@ Public Module Ui
     End Function
 
     Private Sub Answerer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles Answerer.Tick
-        Dim dialog As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(f) f.Modal AndAlso f.Visible AndAlso Not Handled.Contains(f))
+        ' A dialog left open 20 seconds after its answer is closed, so that no test hangs on it.
+        For Each stuck As Form In Application.OpenForms.Cast(Of Form).Where(Function(f) f.Visible AndAlso Handled.ContainsKey(f) AndAlso Now > Handled(f).AddSeconds(20)).ToArray
+            Unexpected.Add("left open: " & stuck.Text)
+            Handled(stuck) = DateTime.MaxValue.AddDays(-1)
+            stuck.BeginInvoke(New Action(AddressOf stuck.Close))
+        Next
+        ' A dialog closed by hiding may be shown again, and is then answered again.
+        For Each hidden As Form In Handled.Keys.Where(Function(f) Not f.Visible).ToArray
+            Handled.Remove(hidden)
+        Next
+        Dim dialog As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(f) f.Modal AndAlso f.Visible AndAlso Not Handled.ContainsKey(f))
         If dialog Is Nothing Then Exit Sub
-        Handled.Add(dialog)
+        Handled(dialog) = Now
         Dim text As String = dialog.Text
         Dim messageText As FieldInfo = dialog.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)
         If messageText IsNot Nothing Then
@@ -191,6 +214,18 @@ Public Module Ui
                 ClickLater(dialog, baseFields("openSaveButton"))
             End If
         End If
+    End Sub
+
+    Private Sub NoFinalizers(ByVal controls As IEnumerable(Of Control))
+        For Each c As Control In controls.ToArray
+            GC.SuppressFinalize(c)
+            If TypeOf c Is ToolStrip Then
+                For Each item As ToolStripItem In CType(c, ToolStrip).Items
+                    GC.SuppressFinalize(item)
+                Next
+            End If
+            NoFinalizers(c.Controls.Cast(Of Control))
+        Next
     End Sub
 
     Private Sub ClickLater(ByVal dialog As Form, ByVal button As Button)
