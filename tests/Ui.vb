@@ -147,13 +147,13 @@ Public Module Ui
     End Function
 
     ''' <summary>
-    ''' A zip holding the given entries, each name followed by its text.
+    ''' A zip holding the given entries, each name followed by its text or bytes.
     ''' </summary>
-    Public Function MakeZip(ByVal zipPath As String, ParamArray entries() As String) As String
+    Public Function MakeZip(ByVal zipPath As String, ParamArray entries() As Object) As String
         Using zip As New ICSharpCode.SharpZipLib.Zip.ZipOutputStream(File.Create(zipPath))
             For i As Integer = 0 To entries.Length - 1 Step 2
-                zip.PutNextEntry(New ICSharpCode.SharpZipLib.Zip.ZipEntry(entries(i)))
-                Dim data() As Byte = Text.Encoding.ASCII.GetBytes(entries(i + 1))
+                zip.PutNextEntry(New ICSharpCode.SharpZipLib.Zip.ZipEntry(CStr(entries(i))))
+                Dim data() As Byte = If(TypeOf entries(i + 1) Is Byte(), entries(i + 1), Text.Encoding.ASCII.GetBytes(CStr(entries(i + 1))))
                 zip.Write(data, 0, data.Length)
             Next
         End Using
