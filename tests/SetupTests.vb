@@ -26,12 +26,15 @@ Public Class SetupTests
             Directory.CreateDirectory(Path.Combine(scratch, "root", name))
         Next
         Dim root As String = Path.Combine(scratch, "root")
+        ' A mapped network drive is stored as its UNC path.
+        Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Network\Z").SetValue("RemotePath", "\\server\share")
         Answer(InSetup(Sub(setup)
                            setup.btnAddDir.PerformClick()
                            setup.btnAddDir.PerformClick()
                            setup.btnMultiAdd.PerformClick()
                            setup.lstFMDirs.SelectedItem = Path.Combine(root, "a")
                            setup.btnRemoveDir.PerformClick()
+                           CallPrivate(setup, "AddFMDir", "Z:\missions", Nothing)
                        End Sub),
                Path.Combine(root, "a"), Path.Combine(root, "a"), "OK", root,
                New Action(Of Form)(Sub(f)
@@ -44,8 +47,8 @@ Public Class SetupTests
         Settle()
 
         Assert.Equal("Directory """ & Path.Combine(root, "a") & """ has already been added.", Messages(0))
-        Assert.Equal({Path.Combine(scratch, "FMs"), Path.Combine(root, "b"), Path.Combine(root, "c")}, Rows("FMDIR"))
-        Assert.Equal(3, FMDIRS.Count)
+        Assert.Equal({Path.Combine(scratch, "FMs"), Path.Combine(root, "b"), Path.Combine(root, "c"), "\\server\share\missions"}, Rows("FMDIR"))
+        Assert.Equal(4, FMDIRS.Count)
     End Sub
 
     <Fact>
