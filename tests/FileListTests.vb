@@ -1,16 +1,5 @@
 Public Class FileListTests
 
-    Private Function StartWith(ByVal scratch As String, ParamArray zips() As String) As Form1
-        Dim thief As String = MakeGame(Path.Combine(scratch, "Thief"), "thief.exe")
-        Configure(scratch, Path.Combine(scratch, "FMs"), thief)
-        For Each zip As String In zips
-            Sql("INSERT INTO FMFiles (Filename, Directory) VALUES (?, ?)", zip, scratch)
-        Next
-        Dim main As Form1 = StartProgram()
-        Settle()
-        Return main
-    End Function
-
     Private Sub GetInfo(ByVal main As Form1, ParamArray rows() As Integer)
         main.DataGridView1.ClearSelection()
         For Each row As Integer In rows

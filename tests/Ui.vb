@@ -112,6 +112,19 @@ Public Module Ui
     End Function
 
     ''' <summary>
+    ''' The program started on a configured catalogue listing the given zips of the scratch folder.
+    ''' </summary>
+    Public Function StartWith(ByVal scratch As String, ParamArray zips() As String) As Form1
+        Configure(scratch, Path.Combine(scratch, "installed"), MakeGame(Path.Combine(scratch, "thief"), "thief.exe"))
+        For Each zip As String In zips
+            Sql("INSERT INTO FMFiles (Filename, Directory) VALUES (?, ?)", zip, scratch)
+        Next
+        Dim main As Form1 = StartProgram()
+        Settle()
+        Return main
+    End Function
+
+    ''' <summary>
     ''' Settings rows as Setup writes them.
     ''' </summary>
     Public Sub Configure(ByVal fmDir As String, ByVal targetDir As String, ParamArray gameExes() As String)

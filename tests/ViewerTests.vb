@@ -2,16 +2,6 @@ Imports System.Drawing
 
 Public Class ViewerTests
 
-    Private Function StartWith(ByVal scratch As String, ParamArray zips() As String) As Form1
-        Configure(scratch, Path.Combine(scratch, "installed"), MakeGame(Path.Combine(scratch, "thief"), "thief.exe"))
-        For Each zip As String In zips
-            Sql("INSERT INTO FMFiles (Filename, Directory) VALUES (?, ?)", zip, scratch)
-        Next
-        Dim main As Form1 = StartProgram()
-        Settle()
-        Return main
-    End Function
-
     Private Sub SelectRow(ByVal main As Form1, ByVal row As Integer)
         main.DataGridView1.ClearSelection()
         main.DataGridView1.Rows(row).Selected = True
