@@ -330,6 +330,7 @@ Partial Public Class Form1
                         .Columns(iCOL).ReadOnly = True
                 End Select
             Next
+            If .RowCount > 0 Then .CurrentCell = .Rows(0).Cells("Filename")
         End With
         TabControl1_SelectedIndexChanged(Nothing, Nothing)
     End Sub

@@ -38,9 +38,8 @@ Partial Public Class Form1
         Dim eAns As DialogResult
         Dim objDir As FolderBrowserDialog
 
-        ' Walks backwards so RemoveAt does not shift entries still to be visited. The loop stops
-        ' at index 1, so entry 0 is never checked here.
-        For loopVar = FMDIRS.Count - 1 To 1 Step -1
+        ' Walks backwards so RemoveAt does not shift entries still to be visited.
+        For loopVar = FMDIRS.Count - 1 To 0 Step -1
             If System.IO.Directory.Exists(CStr(FMDIRS.Item(loopVar))) = False Then
                 eAns = CType(MsgBox("The Fan Misson directory """ & FMDIRS.Item(loopVar) & """ does not exist. Do you want to change it (YES) or remove it (NO)?", MsgBoxStyle.YesNoCancel Or MsgBoxStyle.Question, Nothing), DialogResult)
                 If eAns = Windows.Forms.DialogResult.Cancel Then
@@ -203,7 +202,7 @@ NewIteration:
 
         If MsgBox("Are you sure you wish to permanently erase these files from your hard drive?", MsgBoxStyle.YesNoCancel Or MsgBoxStyle.Question, Nothing) <> MsgBoxResult.Yes Then Exit Sub
 
-        ' Walks backwards because RemoveAt shifts the indexes of later rows.
+        ' Walks backwards because deleting a row shifts the indexes of later rows.
         For lX = DataGridView1.Rows.Count - 1 To 0 Step -1
             If DataGridView1.Rows(lX).Selected = True Then
                 ' The cell values are read for the file delete and the SQL before the grid row is
@@ -211,7 +210,7 @@ NewIteration:
                 File.Delete(DataGridView1.Item(My.Resources.strDirectory, lX).Value & "\" & DataGridView1.Item(My.Resources.strFilename, lX).Value)
                 MDBNonquery("DELETE FROM FMFiles WHERE Directory='" & Convert.ToString(DataGridView1.Item(My.Resources.strDirectory, lX).Value).Replace("'", "''") & "' AND " & _
                 "Filename='" & Convert.ToString(DataGridView1.Item(My.Resources.strFilename, lX).Value).Replace("'", "''") & "'")
-                DataGridView1.Rows.RemoveAt(lX)
+                CType(DataGridView1.Rows(lX).DataBoundItem, DataRowView).Delete()
             End If
         Next lX
     End Sub

@@ -49,8 +49,9 @@ Partial Public Class Form1
 	End Sub
 
 	''' <summary>
-	''' Zips the whole of GameDir, subfolders included, into one archive named after the folder. For
-	''' example, GameDir "C:\Games\Mission1" gives TARGETDIR\TFMM Archived Saves\Mission1.saves.zip.
+	''' Zips the whole of GameDir, subfolders included, into one archive named after the folder in
+	''' lower case, as the install looks it up. For example, GameDir "C:\Games\Mission1" gives
+	''' TARGETDIR\TFMM Archived Saves\mission1.saves.zip.
 	''' </summary>
 	Private Sub ZipDirectories(ByVal GameDir As String)
 		If LoggingEnabled Then WriteLog("Zipping " & GameDir & " saves directory to " & TARGETDIR & "\TFMM Archived Saves")
@@ -61,7 +62,7 @@ Partial Public Class Form1
 		Dim fz As New FastZip
 		' Keeps empty save folders in the archive, so the folder layout is restored intact.
 		fz.CreateEmptyDirectories = True
-		fz.CreateZip(TARGETDIR & "\TFMM Archived Saves\" & dirGameDir.Name & ".saves.zip", GameDir, True, "")
+		fz.CreateZip(TARGETDIR & "\TFMM Archived Saves\" & dirGameDir.Name.ToLower & ".saves.zip", GameDir, True, "")
 	End Sub
 
 	''' <summary>

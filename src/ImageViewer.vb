@@ -232,6 +232,8 @@ Public Class ImageViewer
                   MsgBoxStyle.Question Or MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
             ' Removing the folder means the next open extracts every image again.
             Directory.Delete(ImgDir, True)
+            lstImages.Items.Clear()
+            FlowLayoutPanel1.Controls.Clear()
             MsgBox("All images were deleted.", MsgBoxStyle.Information)
         End If
     End Sub

@@ -479,15 +479,10 @@ SyncDone:
                 ' FM.ZIP" is kept whole.
                 If MissionTitles = "" Then MissionTitles = ZipFileName.Replace(".zip", "")
             End If
-            ' From here ZipFileName and ZipFileDir hold doubled apostrophes, and that is the form
-            ' RefreshFilesGrid receives.
-            ZipFileName = Scrub(ZipFileName)
-            ZipFileDir = Scrub(ZipFileDir)
-
             SQLStr = "UPDATE FMFiles SET [Mission Name]='" & Scrub(MissionTitles) & "'," & _
                 "[Thief Version]='" & ThiefVersion & "'," & _
                 "[File Status]=" & IIf(FileStatus <> "", "'" & Scrub(FileStatus) & "'", "NULL") & _
-                " WHERE [Filename]='" & ZipFileName & "' AND [Directory]='" & ZipFileDir & "'"
+                " WHERE [Filename]='" & Scrub(ZipFileName) & "' AND [Directory]='" & Scrub(ZipFileDir) & "'"
 
             If LoggingEnabled Then WriteLog(SQLStr)
 
@@ -1002,6 +997,7 @@ goMission:
             zf = New ZipFile(zipFile)
         Catch excp As Exception
             MsgBox(excp.Message, MsgBoxStyle.Critical)
+            CloseForm()
             Exit Sub
         End Try
 
@@ -1147,8 +1143,8 @@ NextFile:
             If File.Exists(targetGameDir & "\" & rootDir.FullName.Replace(rootRemove, "") & "\" & fileInfo.Name) Then
                 ' skip this file
             ElseIf Array.IndexOf(ForceHardLinkFile, fileInfo.Name) >= 0 Then
-                If LoggingEnabled Then WriteLog("CreateHardLink: source=" & fileInfo.FullName & " target=" & targetGameDir & "\" & fileInfo.Name)
-                CreateHardLink(targetGameDir & "\" & fileInfo.Name, fileInfo.FullName, Nothing)
+                If LoggingEnabled Then WriteLog("CreateHardLink: source=" & fileInfo.FullName & " target=" & targetGameDir & "\" & rootDir.FullName.Replace(rootRemove, "") & "\" & fileInfo.Name)
+                CreateHardLink(targetGameDir & "\" & rootDir.FullName.Replace(rootRemove, "") & "\" & fileInfo.Name, fileInfo.FullName, Nothing)
             ElseIf Array.IndexOf(FilesToCopy, fileInfo.Name.ToLower) >= 0 Then
                 If LoggingEnabled Then WriteLog("CopyFile: source=" & fileInfo.FullName & " target=" & targetGameDir & "\" & fileInfo.Name)
                 fileInfo.CopyTo(targetGameDir & "\" & rootDir.FullName.Replace(rootRemove, "") & "\" & fileInfo.Name)
@@ -1237,6 +1233,7 @@ NextFile:
                 Dim i As Integer = 19  ' 19 for intro mission, n+1 for highest mission number.
                 Dim dirInfo As New DirectoryInfo(targetdir)
                 Dim array() As FileInfo = dirInfo.GetFiles("*.mis")
+                System.Array.Sort(array, Function(a, b) StringComparer.OrdinalIgnoreCase.Compare(a.Name, b.Name))
                 Dim finfo As FileInfo
                 For Each finfo In array
                     i += 1
@@ -1334,7 +1331,7 @@ NextFile:
         ' t3main.exe takes priority over any exe in the top folder. Otherwise the first of
         ' thief.exe, thief2.exe or shock2.exe found decides, and "" means none, which
         ' CheckGameSetup leaves untouched.
-        If File.Exists(targetdir & "\system\t3main.exe") Then
+        If File.Exists(targetdir & "\System\t3main.exe") Then
             Return My.Resources.strT3
         Else
             ' Read in the directory info

@@ -10,7 +10,7 @@ Module modT1T2Optimize
         Dim t1t2 As Integer = 0
         If T1T2GameDir.ToLower.EndsWith("thief.exe") Then t1t2 = 1
         If T1T2GameDir.ToLower.EndsWith("thief2.exe") Then t1t2 = 2
-        T1T2GameDir = T1T2GameDir.ToLower.Replace("thief.exe", "").Replace("thief2.exe", "")
+        T1T2GameDir = New FileInfo(T1T2GameDir).DirectoryName
 
         'First check for optimization
         If Directory.Exists(T1T2GameDir & "\res") Then
@@ -54,7 +54,7 @@ Module modT1T2Optimize
                     Case "script_module_path"
                         cfgStr &= strarr(0) & " .\" & "+.\" & vbCrLf
                     Case "movie_path"
-                        cfgStr &= strarr(0) & ".\movies" & "+.\movies" & vbCrLf
+                        cfgStr &= strarr(0) & " .\movies" & "+.\movies" & vbCrLf
                 End Select
             Loop
             sr.Close()

@@ -16,8 +16,10 @@ Public Class FileListTests
         File.WriteAllBytes(Path.Combine(scratch, "new.zip"), New Byte(2047999) {})
         Dim other As String = Path.Combine(scratch, "removed")
         Sql("INSERT INTO FMFiles (Filename, Directory) VALUES ('other.zip', ?)", other)
+        Sql("INSERT INTO TFMMSetup (Data, DataType) VALUES (?, 'FMDIR')", other)
         Dim main As Form1 = StartWith(scratch, "gone.zip")
 
+        Answer("No")
         main.SynchronizeFileListToolStripMenuItem.PerformClick()
         WaitFor(Function() main.DataGridView1.RowCount = 1 AndAlso CStr(main.DataGridView1.Rows(0).Cells("Filename").Value) = "new.zip")
         Settle()
@@ -26,6 +28,8 @@ Public Class FileListTests
         Assert.Equal(1, rows.Rows.Count)
         Assert.Equal(2.0, CDbl(rows.Rows(0)(1)))
         Assert.Equal(scratch, rows.Rows(0)(2))
+        Assert.StartsWith("The Fan Misson directory """ & other & """ does not exist.", Messages.Single)
+        Assert.Equal(0L, Scalar("SELECT COUNT(*) FROM TFMMSetup WHERE Data = ?", other))
     End Sub
 
     <Fact>
@@ -33,23 +37,24 @@ Public Class FileListTests
         Dim scratch As String = Fresh()
         Dim t2Mis As String = New String("x"c, 772) & "SKYOBJVAR"
         MakeZip(Path.Combine(scratch, "t2.zip"), "miss20.mis", t2Mis, "strings/titles.str", "title_20: ""The `Bank""")
-        MakeZip(Path.Combine(scratch, "t1.zip"), "miss21.mis", New String("y"c, 2000), "readme.txt", "Title: Old Quarter" & vbCrLf)
+        MakeZip(Path.Combine(scratch, "Thief's Den.zip"), "miss21.mis", New String("y"c, 2000), "readme.txt", "Title: Old Quarter" & vbCrLf)
         MakeZip(Path.Combine(scratch, "t3.zip"), "Content/T3/Maps/map.ibt", "map")
         MakeZip(Path.Combine(scratch, "ss2.zip"), "earth.mis", "ss2")
         MakeZip(Path.Combine(scratch, "notes.zip"), "notes.txt", "nothing")
         File.WriteAllText(Path.Combine(scratch, "broken.zip"), "not a zip")
-        Dim main As Form1 = StartWith(scratch, "t2.zip", "t1.zip", "t3.zip", "ss2.zip", "notes.zip", "broken.zip")
+        Dim main As Form1 = StartWith(scratch, "t2.zip", "Thief's Den.zip", "t3.zip", "ss2.zip", "notes.zip", "broken.zip")
 
         GetInfo(main, 0, 1, 2, 3, 4, 5)
 
         Dim info As Func(Of String, DataRow) = Function(zip) Sql("SELECT [Mission Name], [Thief Version], [File Status] FROM FMFiles WHERE Filename = ?", zip).Rows(0)
         Assert.Equal({"The 'Bank", "T2"}, {info("t2.zip")(0), info("t2.zip")(1)})
-        Assert.Equal({"Old Quarter", "T1"}, {info("t1.zip")(0), info("t1.zip")(1)})
+        Assert.Equal({"Old Quarter", "T1"}, {info("Thief's Den.zip")(0), info("Thief's Den.zip")(1)})
         Assert.Equal({"t3", "T3"}, {info("t3.zip")(0), info("t3.zip")(1)})
         Assert.Equal("SS2", info("ss2.zip")(1))
         Assert.Equal("Not a mission file", info("notes.zip")(2))
         Assert.False(IsDBNull(info("broken.zip")(2)))
         Assert.Equal("The 'Bank", main.DataGridView1.Rows(0).Cells("Mission Name").Value)
+        Assert.Equal({"Old Quarter", "T1"}, {main.DataGridView1.Rows(1).Cells("Mission Name").Value, main.DataGridView1.Rows(1).Cells("Thief Version").Value})
     End Sub
 
     <Fact>
@@ -84,8 +89,12 @@ Public Class FileListTests
         Dim target As String = Path.Combine(scratch, "moved")
         Directory.CreateDirectory(target)
         MakeZip(Path.Combine(scratch, "a.zip"), "a.txt", "a")
-        MakeZip(Path.Combine(scratch, "b.zip"), "b.txt", "b")
-        Dim main As Form1 = StartWith(scratch, "a.zip", "b.zip")
+        For Each name As String In {"b", "c", "d"}
+            MakeZip(Path.Combine(scratch, name & ".zip"), name & ".txt", name)
+        Next
+        Dim main As Form1 = StartWith(scratch, "a.zip", "b.zip", "c.zip", "d.zip")
+        ' The hidden ID column is not left holding the current cell.
+        Assert.Equal("Filename", main.DataGridView1.CurrentCell.OwningColumn.Name)
 
         main.DataGridView1.ClearSelection()
         main.DataGridView1.Rows(0).Selected = True
@@ -98,12 +107,13 @@ Public Class FileListTests
 
         main.DataGridView1.ClearSelection()
         main.DataGridView1.Rows(1).Selected = True
+        main.DataGridView1.Rows(2).Selected = True
         Answer("Yes")
         main.DeleteSelectedMissionFilesToolStripMenuItem.PerformClick()
         Settle()
-        Assert.False(File.Exists(Path.Combine(scratch, "b.zip")))
-        Assert.Equal(0L, Scalar("SELECT COUNT(*) FROM FMFiles WHERE Filename = 'b.zip'"))
-        Assert.Equal(1, main.DataGridView1.RowCount)
+        Assert.False(File.Exists(Path.Combine(scratch, "b.zip")) Or File.Exists(Path.Combine(scratch, "c.zip")))
+        Assert.Equal(0L, Scalar("SELECT COUNT(*) FROM FMFiles WHERE Filename IN ('b.zip', 'c.zip')"))
+        Assert.Equal({"a.zip", "d.zip"}, main.DataGridView1.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells("Filename").Value))
     End Sub
 
     <Fact>

@@ -31,17 +31,17 @@ Public Class InstallTests
     Public Sub InstallReinstallAndUninstall_ThiefMission()
         Dim scratch As String = Fresh()
         Dim thief As String = MakeGame(Path.Combine(scratch, "thief"), "thief.exe", "dark.gam", "user.cfg", "cam.cfg", "motiondb.bin", "miss5.osm", "light.osm", "res/x.crf", "saves/old.sav", "readme.txt")
-        MakeZip(Path.Combine(scratch, "mission.zip"), "miss15.mis", "a", "miss16.mis", "b", "book.str", "text", "res/x.crf", "mission's crf")
-        Dim main As Form1 = StartWithMission(scratch, "T1", "mission.zip", thief)
+        MakeZip(Path.Combine(scratch, "Tower.zip"), "miss20.mis", "a", "miss21.mis", "b", "book.str", "text", "res/x.crf", "mission's crf")
+        Dim main As Form1 = StartWithMission(scratch, "T1", "Tower.zip", thief)
         main.itmDebugLoggingEnabled.PerformClick()
         Assert.Equal("Install Mission", main.btnExecute.Text)
 
         Install(main, "OK")
 
         Dim game As String = Path.Combine(scratch, "thief")
-        Dim installed As String = Path.Combine(scratch, "installed", "mission")
+        Dim installed As String = Path.Combine(scratch, "installed", "Tower")
         Assert.Equal({"Name=The Mission", "GameCode=T1", "TimesPlayed=0"}, File.ReadAllLines(Path.Combine(installed, "TFFM_info.fmi")))
-        Assert.True(File.Exists(Path.Combine(installed, "miss20.mis")) And File.Exists(Path.Combine(installed, "miss21.mis")))
+        Assert.Equal({"a", "b"}, {File.ReadAllText(Path.Combine(installed, "miss20.mis")), File.ReadAllText(Path.Combine(installed, "miss21.mis"))})
         Dim missflag() As String = File.ReadAllLines(Path.Combine(installed, "strings", "missflag.str"))
         Assert.Equal("miss_1: ""skip""", missflag(0))
         Assert.Equal("miss_21: ""no_briefing, no_loadout, end""", missflag.Last)
@@ -55,7 +55,7 @@ Public Class InstallTests
         Assert.False(File.Exists(Path.Combine(installed, "miss5.osm")))
         Assert.False(Directory.Exists(Path.Combine(installed, "saves")))
         Assert.False(File.Exists(Path.Combine(installed, "readme.txt")))
-        Assert.Contains("Installing Mission: mission.zip", File.ReadAllText(Path.Combine(Application.StartupPath, "TFFM Debug Log.txt")))
+        Assert.Contains("Installing Mission: Tower.zip", File.ReadAllText(Path.Combine(Application.StartupPath, "TFFM Debug Log.txt")))
 
         ' Reinstall keeps the save folders.
         main.DataGridView1.ClearSelection()
@@ -76,7 +76,7 @@ Public Class InstallTests
         main.UninstallMissionToolStripMenuItem.PerformClick()
         Settle()
         Assert.False(Directory.Exists(installed))
-        Assert.True(File.Exists(Path.Combine(scratch, "installed", "TFMM Archived Saves", "mission.saves.zip")))
+        Assert.True(File.Exists(Path.Combine(scratch, "installed", "TFMM Archived Saves", "tower.saves.zip")))
 
         main.DataGridView3.Rows(0).Selected = True
         Answer("OK")
@@ -89,7 +89,20 @@ Public Class InstallTests
         main.DataGridView1.Rows(0).Selected = True
         Install(main, "OK")
         Assert.Equal("saved", File.ReadAllText(Path.Combine(installed, "saves", "game.sav")))
-        Assert.False(File.Exists(Path.Combine(scratch, "installed", "TFMM Archived Saves", "mission.saves.zip")))
+        Assert.False(File.Exists(Path.Combine(scratch, "installed", "TFMM Archived Saves", "tower.saves.zip")))
+    End Sub
+
+    <Fact>
+    Public Sub Install_NotAZipShowsTheErrorAndClosesItsWindow()
+        Dim scratch As String = Fresh()
+        File.WriteAllText(Path.Combine(scratch, "broken.zip"), "not a zip")
+        Dim main As Form1 = StartWithMission(scratch, "T1", "broken.zip", MakeGame(Path.Combine(scratch, "thief"), "thief.exe"))
+
+        Answer("OK")
+        main.btnExecute.PerformButtonClick()
+        WaitFor(Function() Not Application.OpenForms.OfType(Of frmLongRunningProcess).Any)
+        Settle()
+        Assert.Contains("central directory", Messages.Single)
     End Sub
 
     <Fact>
@@ -121,10 +134,7 @@ Public Class InstallTests
     <Fact>
     Public Sub Install_Thief3MissionLinksLauncherAppendsUserPatchAndReportsTheMap()
         Dim scratch As String = Fresh()
-        Dim t3 As String = MakeGame(Path.Combine(scratch, "t3"), "System/T3.exe", "System/t3main.exe", "user.ini", "Content/T3/Maps/base.ibt")
-        ' The code names the folder both "System" and "system": on a case-sensitive disk a link
-        ' gives the game both.
-        Process.Start("ln", "-s System " & Path.Combine(scratch, "t3", "system")).WaitForExit()
+        Dim t3 As String = MakeGame(Path.Combine(scratch, "t3"), "System/T3.exe", "System/t3main.exe", "System/default.ini", "user.ini", "Content/T3/Maps/base.ibt")
         Directory.CreateDirectory(Path.Combine(AppDir, "T3Files"))
         File.WriteAllText(Path.Combine(AppDir, "T3Files", "Ion Launcher.exe"), "launcher")
         MakeZip(Path.Combine(scratch, "t3fm.zip"), "CONTENT/T3/MAPS/fm.cbt", "map", "user_patch.ini", "[patch]", "t3fmExtras/readme.txt", "Title: T3 FM")
@@ -137,6 +147,7 @@ Public Class InstallTests
         Assert.Contains("The IBT rebuild tool is not available", File.ReadAllText(Path.Combine(installed, "CONTENT", "T3", "MAPS", "fm.log")))
         Assert.True(SameFile(Path.Combine(AppDir, "T3Files", "Ion Launcher.exe"), Path.Combine(installed, "System", "Ion Launcher.exe")))
         Assert.Equal("user.ini of the game" & Environment.NewLine & "[patch]", File.ReadAllText(Path.Combine(installed, "user.ini")))
+        Assert.True(SameFile(Path.Combine(scratch, "t3", "System", "default.ini"), Path.Combine(installed, "System", "default.ini")))
         Assert.True(SameFile(Path.Combine(scratch, "t3", "Content", "T3", "Maps", "base.ibt"), Path.Combine(installed, "Content", "T3", "Maps", "base.ibt")))
     End Sub
 

@@ -56,17 +56,24 @@ Public Class SetupTests
         Dim scratch As String = Fresh()
         Dim main As Form1 = Configured(scratch)
         Dim thief As String = MakeGame(Path.Combine(scratch, "thief"), "thief.exe", "strings.crf")
-        File.WriteAllText(Path.Combine(scratch, "thief", "install.cfg"), "install_path C:\Thief" & vbCrLf & "language english" & vbCrLf & "resname_base C:\Thief\res" & vbCrLf & "other x" & vbCrLf)
+        File.WriteAllText(Path.Combine(scratch, "thief", "install.cfg"), "install_path C:\Thief" & vbCrLf & "language english" & vbCrLf & "resname_base C:\Thief\res" & vbCrLf & "movie_path C:\Thief\movies" & vbCrLf & "other x" & vbCrLf)
+        ' Already optimized, in a folder whose path has capitals.
+        Dim thief2 As String = MakeGame(Path.Combine(scratch, "Games", "Thief2"), "thief2.exe", "res/x.crf")
         Assert.False(main.Thief1ToolStripMenuItem.Enabled)
 
-        Answer(InSetup(Sub(setup) setup.btnLocateGameExe.PerformClick()), thief, "Yes")
+        Answer(InSetup(Sub(setup)
+                           setup.btnLocateGameExe.PerformClick()
+                           setup.btnLocateGameExe.PerformClick()
+                       End Sub), thief, "Yes", thief2)
         main.SetupToolStripMenuItem.PerformClick()
         Settle()
 
-        Assert.StartsWith("Thief 1 needs to be optimized", Messages(0))
+        Assert.StartsWith("Thief 1 needs to be optimized", Messages.Single)
         Assert.True(File.Exists(Path.Combine(scratch, "thief", "res", "strings.crf")))
-        Assert.Equal({"install_path .\", "language english", "resname_base .\res+.\res"}, File.ReadAllLines(Path.Combine(scratch, "thief", "install.cfg")))
+        Assert.Equal({"install_path .\", "language english", "resname_base .\res+.\res", "movie_path .\movies+.\movies"}, File.ReadAllLines(Path.Combine(scratch, "thief", "install.cfg")))
         Assert.Contains(thief, Rows("GAMEDIR"))
+        Assert.Contains(thief2, Rows("GAMEDIR"))
+        Assert.False(Directory.Exists(Path.Combine(scratch, "games")))
         Assert.True(main.Thief1ToolStripMenuItem.Enabled)
         Assert.True(main.itmMaxCashT1.Enabled)
     End Sub

@@ -63,10 +63,13 @@ Public Class ViewerTests
         main.ViewImagesInMissionFileToolStripMenuItem.PerformClick()
         viewer = Application.OpenForms.OfType(Of ImageViewer).Single
         Assert.Equal({"b.BMP"}, viewer.lstImages.Items.Cast(Of String))
+        viewer.lstImages.SelectedItem = "b.BMP"
         Answer("Yes", "OK")
         viewer.DeleteAllImagesToolStripMenuItem.PerformClick()
         Settle()
         Assert.False(Directory.Exists(imgDir))
+        Assert.Empty(viewer.lstImages.Items)
+        Assert.Empty(viewer.FlowLayoutPanel1.Controls)
         viewer.Close()
 
         SelectRow(main, 1)
