@@ -330,6 +330,9 @@ Partial Public Class Form1
                         .Columns(iCOL).ReadOnly = True
                 End Select
             Next
+            ' Binding opened an edit on the hidden ID cell; it is dropped, not written back, as the
+            ' current cell moves to a visible one.
+            .CancelEdit()
             If .RowCount > 0 Then .CurrentCell = .Rows(0).Cells("Filename")
         End With
         TabControl1_SelectedIndexChanged(Nothing, Nothing)
@@ -621,14 +624,15 @@ Partial Public Class Form1
     ''' </summary>
     Private Sub itmMaxCash_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles itmMaxCashT1.Click, itmMaxCashT2.Click
         Dim DataType As String = IIf(sender Is itmMaxCashT1, "MAX_CASH_T1", "MAX_CASH_T2")
-        For Each sqlStr As String In New String() {"DELETE FROM TFMMSetup WHERE DataType = ?", "INSERT INTO TFMMSetup (DataType, Data) VALUES (?, ?)"}
-            Dim cmd As New OleDbCommand(sqlStr, MDBConn)
-            cmd.Parameters.AddWithValue("@DataType", DataType)
-            If sqlStr.StartsWith("INSERT") Then cmd.Parameters.AddWithValue("@Data", sender.Checked.ToString)
-            MDBConn.Open()
-            cmd.ExecuteNonQuery()
-            MDBConn.Close()
-        Next
+        Dim deleteCmd As New OleDbCommand("DELETE FROM TFMMSetup WHERE DataType = ?", MDBConn)
+        deleteCmd.Parameters.AddWithValue("@DataType", DataType)
+        Dim insertCmd As New OleDbCommand("INSERT INTO TFMMSetup (DataType, Data) VALUES (?, ?)", MDBConn)
+        insertCmd.Parameters.AddWithValue("@DataType", DataType)
+        insertCmd.Parameters.AddWithValue("@Data", sender.Checked.ToString)
+        MDBConn.Open()
+        deleteCmd.ExecuteNonQuery()
+        insertCmd.ExecuteNonQuery()
+        MDBConn.Close()
     End Sub
 
     Private Sub AboutToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AboutToolStripMenuItem.Click
