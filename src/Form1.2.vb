@@ -516,6 +516,8 @@ Partial Public Class Form1
     Private Sub DownloadFromThiefTheCircle(ByVal link As String)
         Dim strSRC As String = GetWebPageSource(link)
         If strSRC = "" Then Exit Sub
+        ' A page with no absolute link has nothing to follow.
+        If strSRC.IndexOf("<a href=""http:") < 0 Then Exit Sub
         ' Adding 9 skips the characters <a href=" so the substring starts at "http:". Only the
         ' first such link on the page is used.
         Dim iMarker As Integer = strSRC.IndexOf("<a href=""http:") + 9

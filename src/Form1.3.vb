@@ -142,6 +142,7 @@ Partial Public Class Form1
         chkCheapThiefMissions.Checked = False
         chkThiefTheCircle.Checked = False
         chkKeepOfMetalAndGold.Checked = False
+        chkShadowDarkKeep.Checked = False
         ' The search text is matched anywhere in the mission name. Quotes are doubled to stay
         ' inside the filter literal.
         DLDV.RowFilter = "[Mission Name] LIKE '%" & txtLinksFind.Text.Replace("'", "''") & "%'"
@@ -285,7 +286,8 @@ NewIteration:
             outstring = ""
             For lColumn = 0 To objGrid.ColumnCount - 1
                 If objGrid.Columns(lColumn).Name = "ID" Then Continue For
-                outstring = outstring & """" & objGrid.Item(lColumn, lRow).Value & ""","
+                ' Quotes inside a value are doubled, as CSV reads them.
+                outstring = outstring & """" & Convert.ToString(objGrid.Item(lColumn, lRow).Value).Replace("""", """""") & ""","
             Next lColumn
             objWrite.WriteLine(outstring.TrimEnd(","c))
         Next lRow
@@ -351,14 +353,16 @@ NewIteration:
     Private Sub CheckForNewerVersionToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckForNewerVersionToolStripMenuItem.Click
         Dim findurl As String = "http://fm-updates.example/Thief/ThiefFanMissionManager.htm"
         Dim sURLSource As String = GetWebPageSource(findurl)
+        ' A page that could not be fetched (GetWebPageSource has said so) or that lacks the marker
+        ' holds no version to compare.
+        If sURLSource.IndexOf("Current Version: <b>v") < 0 Then Exit Sub
 
         ' 21 is the length of "Current Version: <b>v", so startp points just past the "v". For
         ' example, "Current Version: <b>v2.1.3</b>" yields "2.1.3".
         Dim startp As Integer = sURLSource.IndexOf("Current Version: <b>v") + 21
         Dim webversion As String = sURLSource.Substring(startp, sURLSource.IndexOf("<", startp) - startp).Trim()
-        ' Dots are removed and the rest compared as strings. For example, 2.1.3 against 2.1.2
-        ' compares "213" with "212".
-        If webversion.Replace(".", "") <= ver.Replace(".", "") Then
+        ' The parts are compared as numbers, so 2.10.0 is newer than 2.9.0.
+        If New Version(webversion) <= New Version(ver) Then
             MsgBox("You have the latest version.", MsgBoxStyle.Information)
         Else
             If MsgBox("There is a new version available. Do you wish to go to the web site?", CType(MsgBoxStyle.Exclamation + MsgBoxStyle.YesNo, MsgBoxStyle)) = MsgBoxResult.Yes Then

@@ -328,6 +328,8 @@ Partial Public Class Form1
 		Dim sTxt As String
 		Do While inTxt.Contains("[GL")
 			sTxt = inTxt.Substring(inTxt.IndexOf("[GL"))
+			' An opening "[GL" with no "]" after it is left as it is.
+			If sTxt.IndexOf("]") < 0 Then Exit Do
 			sTxt = sTxt.Substring(0, sTxt.IndexOf("]") + 1)
 			inTxt = inTxt.Replace(sTxt, "")
 			inTxt = inTxt.Replace(sTxt.Replace("[", "[/"), "")

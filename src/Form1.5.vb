@@ -95,7 +95,7 @@ Partial Public Class Form1
                     End If
                     If Not System.IO.File.Exists(sFilename & "\shock2.gam.orig") Then System.IO.File.Move(sFilename & "\shock2.gam", sFilename & "\shock2.gam.orig")
                     If System.IO.File.Exists(sFilename & "\shock2.gam") Then IO.File.Delete(sFilename & "\shock2.gam")
-                    System.IO.File.Copy(My.Application.Info.DirectoryPath & "\Patches\SS2_anisotropic_shock2.gam", sFilename & "\shock2.gam")
+                    System.IO.File.Copy(My.Application.Info.DirectoryPath & "\Patches\SS2_crion_shock2.gam", sFilename & "\shock2.gam")
 
                 Case "earthquakedamage"
                     If itmDebugLoggingEnabled.Checked Then
@@ -103,7 +103,7 @@ Partial Public Class Form1
                     End If
                     If Not System.IO.File.Exists(sFilename & "\shock2.gam.orig") Then System.IO.File.Move(sFilename & "\shock2.gam", sFilename & "\shock2.gam.orig")
                     If System.IO.File.Exists(sFilename & "\shock2.gam") Then IO.File.Delete(sFilename & "\shock2.gam")
-                    System.IO.File.Copy(My.Application.Info.DirectoryPath & "\Patches\SS2_crion_shock2.gam", sFilename & "\shock2.gam")
+                    System.IO.File.Copy(My.Application.Info.DirectoryPath & "\Patches\SS2_earthquakedamage_shock2.gam", sFilename & "\shock2.gam")
 
                 Case "garboshnik"
                     If itmDebugLoggingEnabled.Checked Then
@@ -340,7 +340,8 @@ Partial Public Class Form1
         Dim fi As IO.FileInfo
         For Each fi In di.GetFiles
             ' Entries are "full path,FILETIME" with 100-ns ticks since 1601 UTC.
-            ' CompareGameSnapshot takes the path as the text before the first comma.
+            ' CompareGameSnapshot takes the path as the text before the last comma, so a path may
+            ' hold commas.
             fiArrayList.Add(fi.FullName & "," & fi.LastWriteTime.ToFileTime)
         Next
 
@@ -355,13 +356,13 @@ Partial Public Class Form1
         Dim strFileInfo As String
         Dim sReturn As String = ""
         For Each strFileInfo In fiArrayList
-            Dim fiTemp As New FileInfo(strFileInfo.Split(",")(0))
+            Dim fiTemp As New FileInfo(strFileInfo.Substring(0, strFileInfo.LastIndexOf(",")))
             If Array.IndexOf(arrFilesInDirToIgnore, fiTemp.Name.ToLower) < 0 Then
                 ' The stored text is converted to a number for this comparison. A file deleted
                 ' since the snapshot reads as the 1601 placeholder time, so it is reported as
                 ' modified. Files created since the snapshot are not in the list and are never
                 ' reported.
-                If fiTemp.LastWriteTime.ToFileTime <> strFileInfo.Split(",")(1) Then
+                If fiTemp.LastWriteTime.ToFileTime <> strFileInfo.Substring(strFileInfo.LastIndexOf(",") + 1) Then
                     sReturn &= "The file: """ & fiTemp.FullName & """ has been modified." & vbCrLf
                 End If
             End If

@@ -85,7 +85,7 @@ Public Class PlayTests
     End Sub
 
     <Fact>
-    Public Sub PlaySystemShock2_AnisotropicPatchSwapsBothFilesAndPutsThemBack()
+    Public Sub PlaySystemShock2_EachPatchSwapsInItsOwnFilesAndPutsThemBack()
         Dim scratch As String = Fresh()
         Dim shock As String = MakeGame(Path.Combine(scratch, "ss2"), "shock2.exe", "shock2.gam", "res/strings.crf")
         Configure(scratch, Path.Combine(scratch, "installed"), shock)
@@ -94,12 +94,15 @@ Public Class PlayTests
         Settle()
         main.itmDebugLoggingEnabled.PerformClick()
 
-        main.cboPatch.SelectedItem = "anisotropic"
-        main.btnExecute.PerformButtonClick()
-        Settle()
-
         Dim game As String = Path.Combine(scratch, "ss2")
-        Assert.Single(Played(game))
+        For Each patch As String In {"anisotropic", "crion", "earthquakedamage"}
+            File.WriteAllText(Path.Combine(AppDir, "Patches", "SS2_" & patch & "_shock2.gam"), patch & " patch")
+            main.cboPatch.SelectedItem = patch
+            main.btnExecute.PerformButtonClick()
+            Settle()
+            Assert.EndsWith("shock2.gam = " & patch & " patch", Played(game).Last)
+        Next
+        Assert.Equal(3, Played(game).Length)
         Assert.Equal("shock2.gam of the game", File.ReadAllText(Path.Combine(game, "shock2.gam")))
         Assert.Equal("res/strings.crf of the game", File.ReadAllText(Path.Combine(game, "res", "strings.crf")))
         Assert.Contains("Anisotropic patch", File.ReadAllText(Path.Combine(Application.StartupPath, "TFFM Debug Log.txt")))

@@ -87,7 +87,7 @@ Public Class WebTests
     End Sub
 
     <Fact>
-    Public Sub CheckForNewerVersion_SameVersionOrNewerOffersTheSite()
+    Public Sub CheckForNewerVersion_SameVersionOrNewerOffersTheSiteOrAFailedFetchIsShown()
         Dim scratch As String = Fresh()
         Dim page As String = WebPath("http://fm-updates.example/Thief/ThiefFanMissionManager.htm")
         File.WriteAllText(page, "<p>Current Version: <b>v" & GetType(Form1).Assembly.GetName.Version.ToString & "</b></p>")
@@ -98,13 +98,19 @@ Public Class WebTests
         Settle()
         Assert.Equal("You have the latest version.", Messages.Last)
 
-        File.WriteAllText(page, "<p>Current Version: <b>v9.9.9.9</b></p>")
+        File.WriteAllText(page, "<p>Current Version: <b>v10.0.0.0</b></p>")
         Answer("Yes")
         main.CheckForNewerVersionToolStripMenuItem.PerformClick()
         Settle()
         Assert.Equal("There is a new version available. Do you wish to go to the web site?", Messages.Last)
         Assert.Equal("http://fm-updates.example/Thief/ThiefFanMissionManager.htm", main.WebBrowser1.Url.ToString)
         Assert.Equal("Thief Fan Mission Manager", main.lblStatus.Text)
+
+        File.Delete(page)
+        Answer("OK")
+        main.CheckForNewerVersionToolStripMenuItem.PerformClick()
+        Settle()
+        Assert.StartsWith("Failure retrieving web url: http://fm-updates.example/Thief/ThiefFanMissionManager.htm", Messages.Last)
     End Sub
 
     <Fact>
