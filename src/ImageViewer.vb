@@ -28,9 +28,6 @@ Public Class ImageViewer
         ' Otherwise, if we find the directory we can save several steps in displaying them.
         If Not Directory.Exists(ImgDir) Then
 
-            ' The folder is created before the archive is opened, and its existence is what makes
-            ' later opens skip extraction.
-            Directory.CreateDirectory(ImgDir)
             Dim zf As ZipFile = Nothing
             Try
                 zf = New ZipFile(fname)
@@ -49,6 +46,9 @@ Public Class ImageViewer
                 Me.Dispose(True)
                 Exit Sub
             End Try
+            ' The folder is created once the archive has opened, and its existence is what makes
+            ' later opens skip extraction.
+            Directory.CreateDirectory(ImgDir)
 
             For Each ze As ZipEntry In zf
                 ' Extensions match case-insensitively; entries with any other extension are not
@@ -62,6 +62,7 @@ Public Class ImageViewer
                     Or ze.Name.EndsWith(".tga", True, Nothing) _
                     Or ze.Name.EndsWith(".tif", True, Nothing) Then ExtractFile(zf, ze)
             Next
+            zf.Close()
         End If
 
         LoadImageList()
@@ -91,7 +92,8 @@ Public Class ImageViewer
         ' skipped.
         If Not TargetPath.StartsWith(Path.GetFullPath(ImgDir & "\"), StringComparison.OrdinalIgnoreCase) Then Exit Sub
 
-        Dim ExtractingFileStream As New FileStream(TargetPath, FileMode.OpenOrCreate, FileAccess.Write)
+        ' Create cuts a file of the same name from another folder of the archive to the new length.
+        Dim ExtractingFileStream As New FileStream(TargetPath, FileMode.Create, FileAccess.Write)
         Dim FileStream As IO.Stream = zf.GetInputStream(ze)
 
         ' VB array bounds are upper indexes, so this allocates 1025 bytes.
@@ -134,7 +136,8 @@ Public Class ImageViewer
         ' expects the panel to hold only PictureBoxes.
         For i As Integer = (FlowLayoutPanel1.Controls.Count - 1) To 0 Step -1
             p = CType(FlowLayoutPanel1.Controls(i), PictureBox)
-            If (Not lstImages.SelectedItems.Contains(p.Name)) Then FlowLayoutPanel1.Controls.RemoveAt(i)
+            ' A picture taken off the panel is disposed with its bitmap.
+            If (Not lstImages.SelectedItems.Contains(p.Name)) Then FlowLayoutPanel1.Controls.RemoveAt(i) : p.Image.Dispose() : p.Dispose()
         Next
 
         For i As Integer = 0 To lstImages.SelectedItems.Count - 1

@@ -21,8 +21,6 @@ Public Class MultiMedia
         ' Files are extracted only when the cache folder is missing; an existing folder is listed
         ' as it is, so single deleted files do not come back.
         If Not Directory.Exists(MediaDir) Then
-            Directory.CreateDirectory(MediaDir)
-
             Dim zf As ZipFile = Nothing
             Try
                 zf = New ZipFile(fname)
@@ -39,6 +37,9 @@ Public Class MultiMedia
                 Me.Dispose(True)
                 Exit Sub
             End Try
+            ' The folder is made only once the archive has opened, so a failed opening leaves none
+            ' behind to stop the next one.
+            Directory.CreateDirectory(MediaDir)
 
             For Each ze As ZipEntry In zf
                 ' Extensions are matched case-insensitively, so ".MP3" also counts.
@@ -53,6 +54,7 @@ Public Class MultiMedia
                     ExtractFile(zf, ze)
                 End If
             Next
+            zf.Close()
         End If
 
         LoadMediaList()
@@ -78,7 +80,8 @@ Public Class MultiMedia
             Exit Sub
         End If
 
-        Dim fs As New FileStream(target, System.IO.FileMode.OpenOrCreate, System.IO.FileAccess.Write)
+        ' Create cuts a file of the same name from another folder of the archive to the new length.
+        Dim fs As New FileStream(target, System.IO.FileMode.Create, System.IO.FileAccess.Write)
 
         Dim strm As System.IO.Stream = zf.GetInputStream(ze)
         ' VB gives the upper bound here, so the buffer holds 1025 bytes.

@@ -479,9 +479,11 @@ SyncDone:
                 ' FM.ZIP" is kept whole.
                 If MissionTitles = "" Then MissionTitles = ZipFileName.Replace(".zip", "")
             End If
+            ' After a ZipException in GetFMThiefVersion (MissionCount -1) the File Status it wrote
+            ' is kept.
             SQLStr = "UPDATE FMFiles SET [Mission Name]='" & Scrub(MissionTitles) & "'," & _
                 "[Thief Version]='" & ThiefVersion & "'," & _
-                "[File Status]=" & IIf(FileStatus <> "", "'" & Scrub(FileStatus) & "'", "NULL") & _
+                "[File Status]=" & IIf(FileStatus <> "", "'" & Scrub(FileStatus) & "'", IIf(MissionCount < 0, "[File Status]", "NULL")) & _
                 " WHERE [Filename]='" & Scrub(ZipFileName) & "' AND [Directory]='" & Scrub(ZipFileDir) & "'"
 
             If LoggingEnabled Then WriteLog(SQLStr)
@@ -722,8 +724,9 @@ SyncDone:
             End If
 
             sDownloadURL = "http://www.thiefmissions.com/" & sDownloadURL
-            ' KB values become MB by dividing by 1000, so "39 KB" gives 0.039. The unit match is
-            ' case-sensitive.
+            ' KB values become MB by dividing by 1000, so "39 KB" gives 0.039. The unit is matched
+            ' in any case, so "39kb" gives 0.039 too.
+            sFileSize = sFileSize.ToUpper
             If sFileSize.Contains("KB") Then
                 sFileSize = sFileSize.Replace("KB", "").Trim
                 sFileSize = sFileSize / 1000
@@ -872,6 +875,7 @@ goMission:
             sAuthor = sSource.Substring(i_start, sSource.IndexOf("</", i_start) - i_start)
 
             sDownloadURL = "http://www.thief-thecircle.com" & sDownloadURL
+            sFileSize = sFileSize.ToUpper
             If sFileSize.Contains("KB") Then
                 sFileSize = sFileSize.Replace("KB", "").Trim
                 sFileSize = sFileSize / 1000
@@ -1193,7 +1197,7 @@ NextFile:
             If Not Directory.Exists(targetDir & "\" & subdir) Then Directory.CreateDirectory(targetDir & "\" & subdir)
         End If
         If LoggingEnabled Then WriteLog("ExtractFile: " & ze.Name & " target=" & targetDir)
-        Dim fs As New FileStream(targetDir & "\" & ze.Name, FileMode.OpenOrCreate, FileAccess.Write)
+        Dim fs As New FileStream(targetDir & "\" & ze.Name, FileMode.Create, FileAccess.Write)
         Dim s As Stream = zf.GetInputStream(ze)
         Dim b(4096) As Byte
         Dim size As Integer

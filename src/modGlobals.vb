@@ -51,8 +51,12 @@ Module modGlobals
 
         Dim cmd As OleDbCommand = New OleDbCommand(cmdStr, MDBConn)
         MDBConn.Open()
-        Rows = cmd.ExecuteNonQuery
-        MDBConn.Close()
+        ' The shared connection is closed even when the command fails, so later calls can open it.
+        Try
+            Rows = cmd.ExecuteNonQuery
+        Finally
+            MDBConn.Close()
+        End Try
 
         Return Rows
 
@@ -64,8 +68,11 @@ Module modGlobals
 
         Dim cmd As OleDbCommand = New OleDbCommand(cmdStr, MDBConn)
         MDBConn.Open()
-        retStr = cmd.ExecuteScalar
-        MDBConn.Close()
+        Try
+            retStr = cmd.ExecuteScalar
+        Finally
+            MDBConn.Close()
+        End Try
 
         Return retStr
 
@@ -165,7 +172,8 @@ Module modGlobals
                 If Not targetPath.StartsWith(baseFullPath, StringComparison.OrdinalIgnoreCase) Then Continue For
                 Dim i As Int32
                 Dim zipstream As Stream = zip.GetInputStream(entry)
-                Dim fs As FileStream = New FileStream(targetPath, FileMode.OpenOrCreate, FileAccess.Write)
+                ' Create cuts a file that is already there, such as a kept ddfix.ini, to the new length.
+                Dim fs As FileStream = New FileStream(targetPath, FileMode.Create, FileAccess.Write)
                 Do While (True)
                     Array.Clear(barrData, 0, barrData.Length)
                     i = zipstream.Read(barrData, 0, barrData.Length)

@@ -25,6 +25,12 @@ Public Class ToolsTests
         Assert.Equal("ddfix.dll of the game", File.ReadAllText(Path.Combine(game, "ddfix.dll.bak")))
         Assert.Equal("ddfix.ini of the game", File.ReadAllText(Path.Combine(game, "ddfix.ini.bak")))
         Assert.Equal("new dll", File.ReadAllText(Path.Combine(game, "ddfix.dll")))
+        ' Installed again over a longer ddfix.ini, whose backup is kept from the first time.
+        File.WriteAllText(Path.Combine(game, "ddfix.ini"), "[ddfix]" & vbCrLf & "; changed by hand, longer than the downloaded one" & vbCrLf)
+        Answer("Yes", "Yes", "OK")
+        main.itmT1InstallDDFix.PerformClick()
+        Settle()
+        Assert.Equal("[ddfix]" & vbCrLf & ";MenuScreenAspect=1.33333" & vbCrLf, File.ReadAllText(Path.Combine(game, "ddfix.ini")))
 
         Answer("Yes", "OK")
         main.itmT1FullScreenMenu.PerformClick()

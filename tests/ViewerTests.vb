@@ -35,6 +35,7 @@ Public Class ViewerTests
         main.ViewImagesInMissionFileToolStripMenuItem.PerformClick()
         Dim viewer As ImageViewer = Application.OpenForms.OfType(Of ImageViewer).Single
         Assert.Equal({"a.bmp", "b.BMP"}, viewer.lstImages.Items.Cast(Of String).OrderBy(Function(n) n))
+        File.Open(Path.Combine(scratch, "pics.zip"), FileMode.Open, FileAccess.ReadWrite, FileShare.None).Close()
         Dim imgDir As String = Path.Combine(AppDir, "Extracted", "pics.zip Images")
         viewer.lstImages.SelectedItem = "a.bmp"
         viewer.lstImages.SelectedItem = "b.BMP"
@@ -83,16 +84,24 @@ Public Class ViewerTests
     Public Sub BrowseMultiMediaInMissionFile_ListsPlaysCopiesAndDeletes()
         Dim scratch As String = Fresh()
         Dim tone() As Byte = File.ReadAllBytes(Path.Combine(RepoDir, "tests", "data", "tone.mp3"))
-        MakeZip(Path.Combine(scratch, "media.zip"), "snd/a.wav", "RIFF", "snd/speech/b.mp3", tone, "c.txt", "text")
+        File.WriteAllText(Path.Combine(scratch, "media.zip"), "not a zip yet")
         MakeZip(Path.Combine(scratch, "plain.zip"), "readme.txt", "text")
         Dim main As Form1 = StartWith(scratch, "media.zip", "plain.zip")
         Dim copies As String = Path.Combine(scratch, "copies")
         Directory.CreateDirectory(copies)
 
         SelectRow(main, 0)
+        Answer("OK")
+        main.BrowseMultiMediaInMissionFileToolStripMenuItem.PerformClick()
+        Settle()
+        Assert.Empty(Application.OpenForms.OfType(Of MultiMedia))
+
+        ' Once the file is a good zip, the next opening reads it.
+        MakeZip(Path.Combine(scratch, "media.zip"), "snd/a.wav", "RIFF", "snd/speech/b.mp3", tone, "c.txt", "text")
         main.BrowseMultiMediaInMissionFileToolStripMenuItem.PerformClick()
         Dim player As MultiMedia = Application.OpenForms.OfType(Of MultiMedia).Single
         Assert.Equal({"a.wav", "b.mp3"}, player.lstMedia.Items.Cast(Of String).OrderBy(Function(n) n))
+        File.Open(Path.Combine(scratch, "media.zip"), FileMode.Open, FileAccess.ReadWrite, FileShare.None).Close()
         player.lstMedia.SelectedItem = "a.wav"
         player.lstMedia.SelectedItem = "b.mp3"
         Assert.Equal({"a.wav", "b.mp3"}, player.WMP.Items.Cast(Of String).OrderBy(Function(n) n))

@@ -23,7 +23,7 @@ Public Class WebTests
     Public Sub RefreshMissionList_ReadsCheckedSitesThenSiteBoxesAndFindFilter()
         Dim scratch As String = Fresh()
         File.WriteAllText(WebPath("http://www.thiefmissions.com/search.cgi"), "<html><table>" &
-            Cheap("info.cgi?m=lost", "Lost City", "Author A", "1 October, 2007", "39 KB", "Thief 2") &
+            Cheap("info.cgi?m=lost", "Lost City", "Author A", "1 October, 2007", "39 kb", "Thief 2") &
             Cheap("info.cgi?m=ss2", "Ship", "Author B", "2 October, 2007", "2 MB", "System Shock 2") &
             Cheap("info.cgi?m=old", "Old Keep", "Author C", "3 October, 2007", "1.5 MB", "Thief Gold").Replace("white", "#E0E0E0") & "</table></html>")
         File.WriteAllText(WebPath("http://www.shadowdarkkeep.com/fmarchive.htm"), "<html><!-- <TD>3</TD> --><TABLE><TR><TD>3</TD><TD CLASS=""left""><A HREF=""fms/shadow.zip"">Shadow Mission</A></TD>" &
