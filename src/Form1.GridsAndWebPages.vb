@@ -44,7 +44,7 @@ Partial Public Class Form1
         Dim ID As Integer = e.ClickedItem.Text.Substring(0, 2).Trim
         sender.hidedropdown()
         ContextMenuStrip2.Hide()
-        btnPlayMission_Click(ID)
+        PlayMission(ID)
     End Sub
 
     Private Sub btnExecute_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles InstallMissionToolStripMenuItem.Click, itmPlayMission.Click, btnExecute.ButtonClick
@@ -54,17 +54,17 @@ Partial Public Class Form1
             Case "itmPlayMission"
                 sender.hidedropdown()
                 ContextMenuStrip2.Hide()
-                btnPlayMission_Click(0)
+                PlayMission(0)
             Case "InstallMissionToolStripMenuItem"
-                btnInstallMission_Click()
+                InstallMission()
             Case "btnExecute"
                 ' The button's caption decides the action, so these cases must match the resource
                 ' strings exactly, including the "Re" prefix used for reinstalling.
                 Select Case btnExecute.Text
                     Case My.Resources.strInstallMission, My.Resources.strRe & My.Resources.strInstallMission
-                        btnInstallMission_Click()
+                        InstallMission()
                     Case My.Resources.strPlayMission
-                        btnPlayMission_Click(0)
+                        PlayMission(0)
                 End Select
         End Select
     End Sub
@@ -353,7 +353,7 @@ Partial Public Class Form1
         End With
 
         ' Passing Nothing makes the handler refresh the action buttons for the current selection.
-        DataGridView1_CellContentClick(Nothing, Nothing)
+        DataGridView1_CellMouseClick(Nothing, Nothing)
     End Sub
 
     ''' <summary>
@@ -384,7 +384,7 @@ Partial Public Class Form1
 #End Region
 
 #Region "Webpage/Online Files Stuff"
-    Private Sub OnlyT1FMsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles T1FMsToolStripMenuItem.Click, T2FMsToolStripMenuItem.Click, T3FMsToolStripMenuItem.Click, SS2FMsToolStripMenuItem.Click
+    Private Sub ViewFMsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles T1FMsToolStripMenuItem.Click, T2FMsToolStripMenuItem.Click, T3FMsToolStripMenuItem.Click, SS2FMsToolStripMenuItem.Click
         Dim rf As String = ""
         If T1FMsToolStripMenuItem.Checked Then
             rf = rf & "[Thief Version]=" & "'T1' OR "
@@ -493,7 +493,7 @@ Partial Public Class Form1
     ''' This handles CellClick, so a click anywhere in the cell counts. Header clicks arrive with a
     ''' row index of -1.
     ''' </summary>
-    Private Sub DataGridView2_CellContentClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridView2.CellClick
+    Private Sub DataGridView2_CellClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridView2.CellClick
         If e.RowIndex < 0 Or e.ColumnIndex < 0 Then
             Exit Sub
         End If
@@ -562,7 +562,7 @@ Partial Public Class Form1
                     lblSettings.Text = ""
                 End Try
                 SaveListAsToolStripMenuItem.Enabled = True
-                DataGridView1_CellContentClick(Nothing, Nothing)
+                DataGridView1_CellMouseClick(Nothing, Nothing)
             Case 1 'WebPages
                 InstallMissionToolStripMenuItem.Enabled = False
                 itmPlayMission.Enabled = False

@@ -116,7 +116,7 @@ Partial Public Class Form1
 		UpdateExecuteButton()
 	End Sub
 
-	Private Sub DataGridView1_CellContentClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellMouseEventArgs) Handles DataGridView1.CellMouseClick
+	Private Sub DataGridView1_CellMouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellMouseEventArgs) Handles DataGridView1.CellMouseClick
 		UpdateExecuteButton()
 	End Sub
 

@@ -378,7 +378,7 @@ NewIteration:
         Donation.Show()
     End Sub
 
-    Private Sub btnInstallMission_Click()
+    Private Sub InstallMission()
         If DataGridView1.SelectedRows.Count <> 1 Then
             MsgBox("Select 1 Game and try again.", MsgBoxStyle.Information)
         Else

@@ -12,7 +12,7 @@ Partial Public Class Form1
     ''' </summary>
     ''' <param name="MissionIndex"></param>
     ''' <remarks></remarks>
-    Private Sub btnPlayMission_Click(Optional ByVal MissionIndex As Integer = 0)
+    Private Sub PlayMission(Optional ByVal MissionIndex As Integer = 0)
         Dim sFilename As String
         Dim sGameVersion As String
         Dim objTest As Object
@@ -375,7 +375,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub txtFind_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtFilter.TextChanged
+    Private Sub txtFilter_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtFilter.TextChanged
         btnExecute.Visible = False
         InstallMissionToolStripMenuItem.Enabled = False
         ' Every space-separated term must match Filename or Mission Name, and the terms are joined
@@ -424,7 +424,7 @@ Partial Public Class Form1
         End If
     End Sub
 
-    Private Sub SetGameResolutionToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles itmT3SetGameResolution.Click
+    Private Sub itmT3SetGameResolution_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles itmT3SetGameResolution.Click
         ' Resolutions can be set only once a patched t3main.exe is in the application's T3Files
         ' folder.
         If Not IO.File.Exists(My.Application.Info.DirectoryPath & "\T3Files\t3main.exe") Then
@@ -435,7 +435,7 @@ Partial Public Class Form1
         objT3.Show(Me)
     End Sub
 
-    Private Sub InstallDdfixToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles itmSS2InstallDdfix.Click, itmT1InstallDDFix.Click, itmT2InstallDDFix.Click
+    Private Sub itmInstallDDFix_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles itmSS2InstallDdfix.Click, itmT1InstallDDFix.Click, itmT2InstallDDFix.Click
         ' sender.Name is late-bound and must match the designer names exactly. Any other sender
         ' does nothing.
         Select Case sender.name
@@ -448,7 +448,7 @@ Partial Public Class Form1
         End Select
     End Sub
 
-    Private Sub itmSS2GameScreenResolution_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles itmSS2GameScreenResolution.Click, itmT1GameScreenResolution.Click, itmT2GameScreenResolution.Click
+    Private Sub itmGameScreenResolution_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles itmSS2GameScreenResolution.Click, itmT1GameScreenResolution.Click, itmT2GameScreenResolution.Click
         Select Case sender.name
             Case "itmSS2GameScreenResolution"
                 SetGameResolution(My.Resources.strSS2)
@@ -459,7 +459,7 @@ Partial Public Class Form1
         End Select
     End Sub
 
-    Private Sub itmSS2FullScreenMenu_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles itmSS2FullScreenMenu.Click, itmT1FullScreenMenu.Click, itmT2FullScreenMenu.Click
+    Private Sub itmFullScreenMenu_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles itmSS2FullScreenMenu.Click, itmT1FullScreenMenu.Click, itmT2FullScreenMenu.Click
         Select Case sender.name
             Case "itmSS2FullScreenMenu"
                 SetFullScreenMenu(My.Resources.strSS2)
@@ -470,7 +470,7 @@ Partial Public Class Form1
         End Select
     End Sub
 
-    Private Sub EditGameSettingsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles itmT3EditGameSettings.Click
+    Private Sub itmT3EditGameSettings_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles itmT3EditGameSettings.Click
         ' Concatenating with Nothing turns a Nothing result into an empty string. VB compares
         ' Nothing equal to "", so this catches both an unset and an empty path.
         If FindGamePath(My.Resources.strT3) & Nothing = Nothing Then

@@ -137,7 +137,7 @@ skipgame:
         dlgSetup_Load(Nothing, Nothing)
     End Sub
 
-    Private Sub btnResetDB_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnClearAllSettings.Click
+    Private Sub btnClearAllSettings_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnClearAllSettings.Click
         Dim strQ As String = "This will completly erase everything in the database. Are you sure you wish to do this?"
         ' Only Yes goes on; No and Cancel both leave the data as it is.
         If MsgBox(strQ, MsgBoxStyle.YesNoCancel Or MsgBoxStyle.Question) <> MsgBoxResult.Yes Then Exit Sub

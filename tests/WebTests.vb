@@ -15,7 +15,7 @@ Public Class WebTests
 
     Private Sub ClickLink(ByVal main As Form1, ByVal name As String)
         Dim row As DataGridViewRow = main.DataGridView2.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells("Mission Name").Value) = name)
-        CallPrivate(main, "DataGridView2_CellContentClick", main.DataGridView2, New DataGridViewCellEventArgs(main.DataGridView2.Columns("Download URL").Index, row.Index))
+        CallPrivate(main, "DataGridView2_CellClick", main.DataGridView2, New DataGridViewCellEventArgs(main.DataGridView2.Columns("Download URL").Index, row.Index))
         Settle()
     End Sub
 
