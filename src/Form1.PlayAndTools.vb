@@ -13,17 +13,17 @@ Partial Public Class Form1
     ''' <param name="MissionIndex"></param>
     ''' <remarks></remarks>
     Private Sub PlayMission(Optional ByVal MissionIndex As Integer = 0)
-        Dim sFilename As String
+        Dim sGamePath As String
         Dim sGameVersion As String
-        Dim objTest As Object
+        Dim objTimesPlayed As Object
 
         ' A selected row is required here, because SelectedRows(0) throws when nothing is
         ' selected.
-        sFilename = DataGridView3.SelectedRows(0).Cells("colGamePath").Value
+        sGamePath = DataGridView3.SelectedRows(0).Cells("colGamePath").Value
         sGameVersion = DataGridView3.SelectedRows(0).Cells("colGame").Value
 
         If itmDebugLoggingEnabled.Checked Then
-            WriteLog("Playing mission: " & sFilename)
+            WriteLog("Playing mission: " & sGamePath)
         End If
 
         'the following write/restore of .gam files is a test feature
@@ -36,19 +36,19 @@ Partial Public Class Form1
                         WriteLog("Default patch")
                     End If
                     'restore any games that may be patched
-                    If System.IO.File.Exists(sFilename & "\dark.gam.orig") Then
-                        If System.IO.File.Exists(sFilename & "\dark.gam") Then IO.File.Delete(sFilename & "\dark.gam")
-                        System.IO.File.Move(sFilename & "\dark.gam.orig", sFilename & "\dark.gam")
+                    If System.IO.File.Exists(sGamePath & "\dark.gam.orig") Then
+                        If System.IO.File.Exists(sGamePath & "\dark.gam") Then IO.File.Delete(sGamePath & "\dark.gam")
+                        System.IO.File.Move(sGamePath & "\dark.gam.orig", sGamePath & "\dark.gam")
                     End If
 
-                    If System.IO.File.Exists(sFilename & "\shock2.gam.orig") Then
-                        If System.IO.File.Exists(sFilename & "\shock2.gam") Then IO.File.Delete(sFilename & "\shock2.gam")
-                        System.IO.File.Move(sFilename & "\shock2.gam.orig", sFilename & "\shock2.gam")
+                    If System.IO.File.Exists(sGamePath & "\shock2.gam.orig") Then
+                        If System.IO.File.Exists(sGamePath & "\shock2.gam") Then IO.File.Delete(sGamePath & "\shock2.gam")
+                        System.IO.File.Move(sGamePath & "\shock2.gam.orig", sGamePath & "\shock2.gam")
                     End If
 
-                    If System.IO.File.Exists(sFilename & "\res\strings.crf.orig") Then
-                        If System.IO.File.Exists(sFilename & "\res\strings.crf") Then IO.File.Delete(sFilename & "\res\strings.crf")
-                        System.IO.File.Move(sFilename & "\res\strings.crf.orig", sFilename & "\res\strings.crf")
+                    If System.IO.File.Exists(sGamePath & "\res\strings.crf.orig") Then
+                        If System.IO.File.Exists(sGamePath & "\res\strings.crf") Then IO.File.Delete(sGamePath & "\res\strings.crf")
+                        System.IO.File.Move(sGamePath & "\res\strings.crf.orig", sGamePath & "\res\strings.crf")
                     End If
 
                 Case "ultimate difficulty"
@@ -59,21 +59,21 @@ Partial Public Class Form1
                     ' an earlier run that never reached the restore is the real original, so it is
                     ' kept and the current file, possibly an old patch, is just deleted. Move
                     ' throws if neither file exists.
-                    If Not System.IO.File.Exists(sFilename & "\dark.gam.orig") Then System.IO.File.Move(sFilename & "\dark.gam", sFilename & "\dark.gam.orig")
-                    If System.IO.File.Exists(sFilename & "\dark.gam") Then IO.File.Delete(sFilename & "\dark.gam")
+                    If Not System.IO.File.Exists(sGamePath & "\dark.gam.orig") Then System.IO.File.Move(sGamePath & "\dark.gam", sGamePath & "\dark.gam.orig")
+                    If System.IO.File.Exists(sGamePath & "\dark.gam") Then IO.File.Delete(sGamePath & "\dark.gam")
                     Select Case sGameVersion
                         Case My.Resources.strT1
-                            System.IO.File.Copy(My.Application.Info.DirectoryPath & "\Patches\T1_UltimateDifficulty_dark.gam", sFilename & "\dark.gam")
+                            System.IO.File.Copy(My.Application.Info.DirectoryPath & "\Patches\T1_UltimateDifficulty_dark.gam", sGamePath & "\dark.gam")
                         Case My.Resources.strT2
-                            System.IO.File.Copy(My.Application.Info.DirectoryPath & "\Patches\T2_UltimateDifficulty_dark.gam", sFilename & "\dark.gam")
+                            System.IO.File.Copy(My.Application.Info.DirectoryPath & "\Patches\T2_UltimateDifficulty_dark.gam", sGamePath & "\dark.gam")
                     End Select
                 Case "zombie mode"
                     If itmDebugLoggingEnabled.Checked Then
                         WriteLog("Zombie mode patch")
                     End If
-                    If Not System.IO.File.Exists(sFilename & "\dark.gam.orig") Then System.IO.File.Move(sFilename & "\dark.gam", sFilename & "\dark.gam.orig")
-                    If System.IO.File.Exists(sFilename & "\dark.gam") Then IO.File.Delete(sFilename & "\dark.gam")
-                    System.IO.File.Copy(My.Application.Info.DirectoryPath & "\Patches\T1_Zombie_dark.gam", sFilename & "\dark.gam")
+                    If Not System.IO.File.Exists(sGamePath & "\dark.gam.orig") Then System.IO.File.Move(sGamePath & "\dark.gam", sGamePath & "\dark.gam.orig")
+                    If System.IO.File.Exists(sGamePath & "\dark.gam") Then IO.File.Delete(sGamePath & "\dark.gam")
+                    System.IO.File.Copy(My.Application.Info.DirectoryPath & "\Patches\T1_Zombie_dark.gam", sGamePath & "\dark.gam")
 
                 Case "anisotropic"
                     If itmDebugLoggingEnabled.Checked Then
@@ -81,45 +81,45 @@ Partial Public Class Form1
                     End If
                     ' Both shock2.gam and strings.crf are replaced, and both are restored after
                     ' the game exits.
-                    If Not System.IO.File.Exists(sFilename & "\shock2.gam.orig") Then System.IO.File.Move(sFilename & "\shock2.gam", sFilename & "\shock2.gam.orig")
-                    If System.IO.File.Exists(sFilename & "\shock2.gam") Then IO.File.Delete(sFilename & "\shock2.gam")
-                    System.IO.File.Copy(My.Application.Info.DirectoryPath & "\Patches\SS2_anisotropic_shock2.gam", sFilename & "\shock2.gam")
+                    If Not System.IO.File.Exists(sGamePath & "\shock2.gam.orig") Then System.IO.File.Move(sGamePath & "\shock2.gam", sGamePath & "\shock2.gam.orig")
+                    If System.IO.File.Exists(sGamePath & "\shock2.gam") Then IO.File.Delete(sGamePath & "\shock2.gam")
+                    System.IO.File.Copy(My.Application.Info.DirectoryPath & "\Patches\SS2_anisotropic_shock2.gam", sGamePath & "\shock2.gam")
 
-                    If Not System.IO.File.Exists(sFilename & "\res\strings.crf.orig") Then System.IO.File.Move(sFilename & "\res\strings.crf", sFilename & "\res\strings.crf.orig")
-                    If System.IO.File.Exists(sFilename & "\res\strings.crf") Then IO.File.Delete(sFilename & "\res\strings.crf")
-                    System.IO.File.Copy(My.Application.Info.DirectoryPath & "\Patches\SS2_anisotropic_strings.crf", sFilename & "\res\strings.crf")
+                    If Not System.IO.File.Exists(sGamePath & "\res\strings.crf.orig") Then System.IO.File.Move(sGamePath & "\res\strings.crf", sGamePath & "\res\strings.crf.orig")
+                    If System.IO.File.Exists(sGamePath & "\res\strings.crf") Then IO.File.Delete(sGamePath & "\res\strings.crf")
+                    System.IO.File.Copy(My.Application.Info.DirectoryPath & "\Patches\SS2_anisotropic_strings.crf", sGamePath & "\res\strings.crf")
 
                 Case "crion"
                     If itmDebugLoggingEnabled.Checked Then
                         WriteLog("crion patch")
                     End If
-                    If Not System.IO.File.Exists(sFilename & "\shock2.gam.orig") Then System.IO.File.Move(sFilename & "\shock2.gam", sFilename & "\shock2.gam.orig")
-                    If System.IO.File.Exists(sFilename & "\shock2.gam") Then IO.File.Delete(sFilename & "\shock2.gam")
-                    System.IO.File.Copy(My.Application.Info.DirectoryPath & "\Patches\SS2_crion_shock2.gam", sFilename & "\shock2.gam")
+                    If Not System.IO.File.Exists(sGamePath & "\shock2.gam.orig") Then System.IO.File.Move(sGamePath & "\shock2.gam", sGamePath & "\shock2.gam.orig")
+                    If System.IO.File.Exists(sGamePath & "\shock2.gam") Then IO.File.Delete(sGamePath & "\shock2.gam")
+                    System.IO.File.Copy(My.Application.Info.DirectoryPath & "\Patches\SS2_crion_shock2.gam", sGamePath & "\shock2.gam")
 
                 Case "earthquakedamage"
                     If itmDebugLoggingEnabled.Checked Then
                         WriteLog("earthquakedamage patch")
                     End If
-                    If Not System.IO.File.Exists(sFilename & "\shock2.gam.orig") Then System.IO.File.Move(sFilename & "\shock2.gam", sFilename & "\shock2.gam.orig")
-                    If System.IO.File.Exists(sFilename & "\shock2.gam") Then IO.File.Delete(sFilename & "\shock2.gam")
-                    System.IO.File.Copy(My.Application.Info.DirectoryPath & "\Patches\SS2_earthquakedamage_shock2.gam", sFilename & "\shock2.gam")
+                    If Not System.IO.File.Exists(sGamePath & "\shock2.gam.orig") Then System.IO.File.Move(sGamePath & "\shock2.gam", sGamePath & "\shock2.gam.orig")
+                    If System.IO.File.Exists(sGamePath & "\shock2.gam") Then IO.File.Delete(sGamePath & "\shock2.gam")
+                    System.IO.File.Copy(My.Application.Info.DirectoryPath & "\Patches\SS2_earthquakedamage_shock2.gam", sGamePath & "\shock2.gam")
 
                 Case "garboshnik"
                     If itmDebugLoggingEnabled.Checked Then
                         WriteLog("Garboshnik patch")
                     End If
-                    If Not System.IO.File.Exists(sFilename & "\shock2.gam.orig") Then System.IO.File.Move(sFilename & "\shock2.gam", sFilename & "\shock2.gam.orig")
-                    If System.IO.File.Exists(sFilename & "\shock2.gam") Then IO.File.Delete(sFilename & "\shock2.gam")
-                    System.IO.File.Copy(My.Application.Info.DirectoryPath & "\Patches\SS2_garboshnik_shock2.gam", sFilename & "\shock2.gam")
+                    If Not System.IO.File.Exists(sGamePath & "\shock2.gam.orig") Then System.IO.File.Move(sGamePath & "\shock2.gam", sGamePath & "\shock2.gam.orig")
+                    If System.IO.File.Exists(sGamePath & "\shock2.gam") Then IO.File.Delete(sGamePath & "\shock2.gam")
+                    System.IO.File.Copy(My.Application.Info.DirectoryPath & "\Patches\SS2_garboshnik_shock2.gam", sGamePath & "\shock2.gam")
 
                 Case "goit"
                     If itmDebugLoggingEnabled.Checked Then
                         WriteLog("Goit patch")
                     End If
-                    If Not System.IO.File.Exists(sFilename & "\shock2.gam.orig") Then System.IO.File.Move(sFilename & "\shock2.gam", sFilename & "\shock2.gam.orig")
-                    If System.IO.File.Exists(sFilename & "\shock2.gam") Then IO.File.Delete(sFilename & "\shock2.gam")
-                    System.IO.File.Copy(My.Application.Info.DirectoryPath & "\Patches\SS2_goit_shock2.gam", sFilename & "\shock2.gam")
+                    If Not System.IO.File.Exists(sGamePath & "\shock2.gam.orig") Then System.IO.File.Move(sGamePath & "\shock2.gam", sGamePath & "\shock2.gam.orig")
+                    If System.IO.File.Exists(sGamePath & "\shock2.gam") Then IO.File.Delete(sGamePath & "\shock2.gam")
+                    System.IO.File.Copy(My.Application.Info.DirectoryPath & "\Patches\SS2_goit_shock2.gam", sGamePath & "\shock2.gam")
 
             End Select
         End If
@@ -171,12 +171,12 @@ Partial Public Class Form1
 
             ' The backup is made only once. Later launches keep the existing user.cfg.bak as the
             ' reference copy, and Move throws if neither file exists.
-            If Not System.IO.File.Exists(sFilename & "\user.cfg.bak") Then
-                System.IO.File.Move(sFilename & "\user.cfg", sFilename & "\user.cfg.bak")
+            If Not System.IO.File.Exists(sGamePath & "\user.cfg.bak") Then
+                System.IO.File.Move(sGamePath & "\user.cfg", sGamePath & "\user.cfg.bak")
             End If
             ' user.cfg is deleted even when no config is generated, and it is then copied back
             ' from the backup.
-            If System.IO.File.Exists(sFilename & "\user.cfg") Then IO.File.Delete(sFilename & "\user.cfg")
+            If System.IO.File.Exists(sGamePath & "\user.cfg") Then IO.File.Delete(sGamePath & "\user.cfg")
 
             'write the new ones
 
@@ -188,20 +188,20 @@ Partial Public Class Form1
                 ' merged with the backup. Example: T1, MissionIndex 3, max cash off gives
                 ' "starting_mission 3", "cash_bonus 1500" and the mission_map line, each on its
                 ' own line.
-                Dim swUserConfig As New IO.StreamWriter(sFilename & "\user.cfg", False)
+                Dim swUserConfig As New IO.StreamWriter(sGamePath & "\user.cfg", False)
                 swUserConfig.Write(sTFMMUserConfig)
                 swUserConfig.Close()
                 swUserConfig = Nothing
 
             Else
                 'restore user.cfg
-                System.IO.File.Copy(sFilename & "\user.cfg.bak", sFilename & "\user.cfg", True)
+                System.IO.File.Copy(sGamePath & "\user.cfg.bak", sGamePath & "\user.cfg", True)
             End If
         End If
 
         Dim objThief As New System.Diagnostics.Process
 
-        objThief.StartInfo.WorkingDirectory = sFilename
+        objThief.StartInfo.WorkingDirectory = sGamePath
         ' With UseShellExecute True, a relative FileName is looked up in WorkingDirectory, so the
         ' executable names below are relative to the game folder.
         objThief.StartInfo.UseShellExecute = True
@@ -215,14 +215,14 @@ Partial Public Class Form1
         End Select
 
         'increment times played
-        objTest = DataGridView3.SelectedRows(0).Cells("colTimesPlayed").Value
+        objTimesPlayed = DataGridView3.SelectedRows(0).Cells("colTimesPlayed").Value
         ' An empty or non-numeric cell, such as DBNull, starts the count at 1.
-        If IsNumeric(objTest) Then
-            objTest += 1
+        If IsNumeric(objTimesPlayed) Then
+            objTimesPlayed += 1
         Else
-            objTest = 1
+            objTimesPlayed = 1
         End If
-        DataGridView3.SelectedRows(0).Cells("colTimesPlayed").Value = objTest
+        DataGridView3.SelectedRows(0).Cells("colTimesPlayed").Value = objTimesPlayed
 
         ' The end-edit handler is called with Nothing for both arguments, so it must accept them.
         DataGridView3_CellEndEdit(Nothing, Nothing)
@@ -292,26 +292,26 @@ Partial Public Class Form1
         ' above does not rethrow. If a step before the Try throws, the method leaves before this
         ' point. The .orig and .bak files left behind are then caught by the Exists checks on the
         ' next launch.
-        If System.IO.File.Exists(sFilename & "\dark.gam.orig") Then
-            If System.IO.File.Exists(sFilename & "\dark.gam") Then IO.File.Delete(sFilename & "\dark.gam")
-            System.IO.File.Move(sFilename & "\dark.gam.orig", sFilename & "\dark.gam")
+        If System.IO.File.Exists(sGamePath & "\dark.gam.orig") Then
+            If System.IO.File.Exists(sGamePath & "\dark.gam") Then IO.File.Delete(sGamePath & "\dark.gam")
+            System.IO.File.Move(sGamePath & "\dark.gam.orig", sGamePath & "\dark.gam")
         End If
 
-        If System.IO.File.Exists(sFilename & "\shock2.gam.orig") Then
-            If System.IO.File.Exists(sFilename & "\shock2.gam") Then IO.File.Delete(sFilename & "\shock2.gam")
-            System.IO.File.Move(sFilename & "\shock2.gam.orig", sFilename & "\shock2.gam")
+        If System.IO.File.Exists(sGamePath & "\shock2.gam.orig") Then
+            If System.IO.File.Exists(sGamePath & "\shock2.gam") Then IO.File.Delete(sGamePath & "\shock2.gam")
+            System.IO.File.Move(sGamePath & "\shock2.gam.orig", sGamePath & "\shock2.gam")
         End If
 
-        If System.IO.File.Exists(sFilename & "\res\strings.crf.orig") Then
-            If System.IO.File.Exists(sFilename & "\res\strings.crf") Then IO.File.Delete(sFilename & "\res\strings.crf")
-            System.IO.File.Move(sFilename & "\res\strings.crf.orig", sFilename & "\res\strings.crf")
+        If System.IO.File.Exists(sGamePath & "\res\strings.crf.orig") Then
+            If System.IO.File.Exists(sGamePath & "\res\strings.crf") Then IO.File.Delete(sGamePath & "\res\strings.crf")
+            System.IO.File.Move(sGamePath & "\res\strings.crf.orig", sGamePath & "\res\strings.crf")
         End If
 
-        If System.IO.File.Exists(sFilename & "\user.cfg.bak") Then
-            If System.IO.File.Exists(sFilename & "\user.cfg") Then IO.File.Delete(sFilename & "\user.cfg")
+        If System.IO.File.Exists(sGamePath & "\user.cfg.bak") Then
+            If System.IO.File.Exists(sGamePath & "\user.cfg") Then IO.File.Delete(sGamePath & "\user.cfg")
             ' The backup is copied, not moved, so it survives. After every exit, user.cfg is reset
             ' to the backup taken on the first launch.
-            System.IO.File.Copy(sFilename & "\user.cfg.bak", sFilename & "\user.cfg")
+            System.IO.File.Copy(sGamePath & "\user.cfg.bak", sGamePath & "\user.cfg")
         End If
 
         If itmDebugLoggingEnabled.Checked Then

@@ -217,9 +217,9 @@ Public Class ImageViewer
 
             ' Once the folder is empty it is removed, so the next open extracts from the archive
             ' again.
-            Dim dileefs As New IO.DirectoryInfo(ImgDir)
-            If dileefs.GetFiles.Length = 0 Then
-                dileefs = Nothing
+            Dim diImages As New IO.DirectoryInfo(ImgDir)
+            If diImages.GetFiles.Length = 0 Then
+                diImages = Nothing
                 Directory.Delete(ImgDir, False)
             End If
 
@@ -245,9 +245,9 @@ Public Class ImageViewer
         ' An empty folder, as left by an archive with no images, is removed so the archive is read
         ' again next time.
         If Directory.Exists(ImgDir) Then
-            Dim dileefs As New IO.DirectoryInfo(ImgDir)
-            If dileefs.GetFiles.Length = 0 Then
-                dileefs = Nothing
+            Dim diImages As New IO.DirectoryInfo(ImgDir)
+            If diImages.GetFiles.Length = 0 Then
+                diImages = Nothing
                 Directory.Delete(ImgDir, False)
             End If
         End If

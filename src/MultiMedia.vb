@@ -102,9 +102,9 @@ Public Class MultiMedia
     End Sub
     Private Sub LoadMediaList()
         Dim di As New DirectoryInfo(MediaDir)
-        Dim dummyfi As FileInfo
-        For Each dummyfi In di.GetFiles()
-            lstMedia.Items.Add(dummyfi.Name)
+        Dim fi As FileInfo
+        For Each fi In di.GetFiles()
+            lstMedia.Items.Add(fi.Name)
         Next
     End Sub
     ''' <summary>
@@ -139,7 +139,7 @@ Public Class MultiMedia
     Private Sub CopySelectedMediaToToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CopySelectedMediaToToolStripMenuItem.Click
         Dim Items As Integer = lstMedia.SelectedItems.Count
         Dim fbd As FolderBrowserDialog
-        Dim strDescription As String = ""
+        Dim destinationDir As String = ""
 
         If Items = 0 Then
             Exit Sub
@@ -150,19 +150,19 @@ Public Class MultiMedia
             .Description = "Select destination folder for media files..."
             .ShowNewFolderButton = True
             If .ShowDialog = Windows.Forms.DialogResult.OK Then
-                strDescription = .SelectedPath
+                destinationDir = .SelectedPath
             Else
                 Exit Sub
             End If
         End With
         ' The trailing backslash lets file names be appended directly; a drive root already has
         ' one.
-        If Not strDescription.EndsWith("\") Then
-            strDescription &= "\"
+        If Not destinationDir.EndsWith("\") Then
+            destinationDir &= "\"
         End If
         For li As Integer = 0 To lstMedia.SelectedItems.Count - 1
-            If File.Exists(strDescription & lstMedia.SelectedItems(li).ToString) Then
-                Select Case MsgBox(strDescription & lstMedia.SelectedItems(li).ToString & " already exists. Overwrite it?", MsgBoxStyle.Question Or MsgBoxStyle.YesNoCancel)
+            If File.Exists(destinationDir & lstMedia.SelectedItems(li).ToString) Then
+                Select Case MsgBox(destinationDir & lstMedia.SelectedItems(li).ToString & " already exists. Overwrite it?", MsgBoxStyle.Question Or MsgBoxStyle.YesNoCancel)
                     Case MsgBoxResult.No
                         ' Items ends up as the number actually copied; Cancel leaves earlier
                         ' copies in place and shows no summary.
@@ -173,12 +173,12 @@ Public Class MultiMedia
                     Case MsgBoxResult.Yes
                         ' File.Copy without overwrite throws if the target exists, so the old file
                         ' is deleted first.
-                        File.Delete(strDescription & lstMedia.SelectedItems(li).ToString)
+                        File.Delete(destinationDir & lstMedia.SelectedItems(li).ToString)
                 End Select
             End If
-            File.Copy(MediaDir & "\" & lstMedia.SelectedItems(li).ToString, strDescription & lstMedia.SelectedItems(li).ToString)
+            File.Copy(MediaDir & "\" & lstMedia.SelectedItems(li).ToString, destinationDir & lstMedia.SelectedItems(li).ToString)
         Next
-        MsgBox(Items & " media files copied to " & strDescription.TrimEnd("\"c))
+        MsgBox(Items & " media files copied to " & destinationDir.TrimEnd("\"c))
     End Sub
     Private Sub DeleteSelectedMediaToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DeleteSelectedMediaToolStripMenuItem.Click
         Dim Items As Integer = lstMedia.SelectedItems.Count

@@ -207,7 +207,7 @@ Public Class dlgT3DefaultIni
         Dim strIniLine As String = ""
         Dim streamWriter As System.IO.StreamWriter
         Dim sLine As String() = Nothing
-        Dim strDateString As New System.Text.StringBuilder
+        Dim newIniText As New System.Text.StringBuilder
         ' The whole file is read into memory first. The reader must be closed before the same path
         ' is reopened for writing with append set to False.
         Dim streamReader As New System.IO.StreamReader(DefaultIniFile)
@@ -222,84 +222,84 @@ Public Class dlgT3DefaultIni
             Select Case sLine(0)
                 ' Text box contents are written verbatim with no numeric check.
                 Case "JumpHeight__t"
-                    strDateString.AppendLine(sLine(0) + "=" + txtJumpHeight.Text)
+                    newIniText.AppendLine(sLine(0) + "=" + txtJumpHeight.Text)
                 Case "CreepMultiplier"
-                    strDateString.AppendLine(sLine(0) + "=" + txtCreepMult.Text)
+                    newIniText.AppendLine(sLine(0) + "=" + txtCreepMult.Text)
 
                 Case "WalkMultiplier"
-                    strDateString.AppendLine(sLine(0) + "=" + txtWalkMult.Text)
+                    newIniText.AppendLine(sLine(0) + "=" + txtWalkMult.Text)
 
                 Case "bLowGore"
                     ' CStr of a Boolean gives "True" or "False", which CBool in ReadDefaultIni
                     ' reads back.
-                    strDateString.AppendLine(sLine(0) + "=" + CStr(chkLowGore.Checked))
+                    newIniText.AppendLine(sLine(0) + "=" + CStr(chkLowGore.Checked))
 
                 Case "bVeryLowGore"
-                    strDateString.AppendLine(sLine(0) + "=" + CStr(chkVeryLowGore.Checked))
+                    newIniText.AppendLine(sLine(0) + "=" + CStr(chkVeryLowGore.Checked))
 
                 Case "ShowIntroMovies"
-                    strDateString.AppendLine(sLine(0) + "=" + CStr(chkShowIntroMovies.Checked))
+                    newIniText.AppendLine(sLine(0) + "=" + CStr(chkShowIntroMovies.Checked))
 
                 Case "bAutoResurrect__t"
-                    strDateString.AppendLine(sLine(0) + "=" + CStr(chkAutoResurrect.Checked))
+                    newIniText.AppendLine(sLine(0) + "=" + CStr(chkAutoResurrect.Checked))
 
                 Case "Difficulty_AIVisual_Mult_Easy"
-                    strDateString.AppendLine(sLine(0) + "=" + txtDifficulty_AIVisual_Mult_Easy.Text)
+                    newIniText.AppendLine(sLine(0) + "=" + txtDifficulty_AIVisual_Mult_Easy.Text)
                 Case "Difficulty_AIVisual_Mult_Normal"
-                    strDateString.AppendLine(sLine(0) + "=" + txtDifficulty_AIVisual_Mult_Normal.Text)
+                    newIniText.AppendLine(sLine(0) + "=" + txtDifficulty_AIVisual_Mult_Normal.Text)
                 Case "Difficulty_AIVisual_Mult_Hard"
-                    strDateString.AppendLine(sLine(0) + "=" + txtDifficulty_AIVisual_Mult_Hard.Text)
+                    newIniText.AppendLine(sLine(0) + "=" + txtDifficulty_AIVisual_Mult_Hard.Text)
                 Case "Difficulty_AIVisual_Mult_Expert"
-                    strDateString.AppendLine(sLine(0) + "=" + txtDifficulty_AIVisual_Mult_Expert.Text)
+                    newIniText.AppendLine(sLine(0) + "=" + txtDifficulty_AIVisual_Mult_Expert.Text)
 
                 Case "Difficulty_AIAudio_Mult_Easy"
-                    strDateString.AppendLine(sLine(0) + "=" + txtDifficulty_AIAudio_Mult_Easy.Text)
+                    newIniText.AppendLine(sLine(0) + "=" + txtDifficulty_AIAudio_Mult_Easy.Text)
                 Case "Difficulty_AIAudio_Mult_Normal"
-                    strDateString.AppendLine(sLine(0) + "=" + txtDifficulty_AIAudio_Mult_Normal.Text)
+                    newIniText.AppendLine(sLine(0) + "=" + txtDifficulty_AIAudio_Mult_Normal.Text)
                 Case "Difficulty_AIAudio_Mult_Hard"
-                    strDateString.AppendLine(sLine(0) + "=" + txtDifficulty_AIAudio_Mult_Hard.Text)
+                    newIniText.AppendLine(sLine(0) + "=" + txtDifficulty_AIAudio_Mult_Hard.Text)
                 Case "Difficulty_AIAudio_Mult_Expert"
-                    strDateString.AppendLine(sLine(0) + "=" + txtDifficulty_AIAudio_Mult_Expert.Text)
+                    newIniText.AppendLine(sLine(0) + "=" + txtDifficulty_AIAudio_Mult_Expert.Text)
 
                 Case "Difficulty_AITactile_Mult_Easy"
-                    strDateString.AppendLine(sLine(0) + "=" + txtDifficulty_AITactile_Mult_Easy.Text)
+                    newIniText.AppendLine(sLine(0) + "=" + txtDifficulty_AITactile_Mult_Easy.Text)
                 Case "Difficulty_AITactile_Mult_Normal"
-                    strDateString.AppendLine(sLine(0) + "=" + txtDifficulty_AITactile_Mult_Normal.Text)
+                    newIniText.AppendLine(sLine(0) + "=" + txtDifficulty_AITactile_Mult_Normal.Text)
                 Case "Difficulty_AITactile_Mult_Hard"
-                    strDateString.AppendLine(sLine(0) + "=" + txtDifficulty_AITactile_Mult_Hard.Text)
+                    newIniText.AppendLine(sLine(0) + "=" + txtDifficulty_AITactile_Mult_Hard.Text)
                 Case "Difficulty_AITactile_Mult_Expert"
-                    strDateString.AppendLine(sLine(0) + "=" + txtDifficulty_AITactile_Mult_Expert.Text)
+                    newIniText.AppendLine(sLine(0) + "=" + txtDifficulty_AITactile_Mult_Expert.Text)
 
                 Case "Difficulty_AIHitPoints_Mult_Easy"
-                    strDateString.AppendLine(sLine(0) + "=" + txtDifficulty_AIHitPoints_Mult_Easy.Text)
+                    newIniText.AppendLine(sLine(0) + "=" + txtDifficulty_AIHitPoints_Mult_Easy.Text)
                 Case "Difficulty_AIHitPoints_Mult_Normal"
-                    strDateString.AppendLine(sLine(0) + "=" + txtDifficulty_AIHitPoints_Mult_Normal.Text)
+                    newIniText.AppendLine(sLine(0) + "=" + txtDifficulty_AIHitPoints_Mult_Normal.Text)
                 Case "Difficulty_AIHitPoints_Mult_Hard"
-                    strDateString.AppendLine(sLine(0) + "=" + txtDifficulty_AIHitPoints_Mult_Hard.Text)
+                    newIniText.AppendLine(sLine(0) + "=" + txtDifficulty_AIHitPoints_Mult_Hard.Text)
                 Case "Difficulty_AIHitPoints_Mult_Expert"
-                    strDateString.AppendLine(sLine(0) + "=" + txtDifficulty_AIHitPoints_Mult_Expert.Text)
+                    newIniText.AppendLine(sLine(0) + "=" + txtDifficulty_AIHitPoints_Mult_Expert.Text)
 
                 Case "Difficulty_AICombatSpeed_Mult_Easy"
-                    strDateString.AppendLine(sLine(0) + "=" + txtDifficulty_AICombatSpeed_Mult_Easy.Text)
+                    newIniText.AppendLine(sLine(0) + "=" + txtDifficulty_AICombatSpeed_Mult_Easy.Text)
                 Case "Difficulty_AICombatSpeed_Mult_Normal"
-                    strDateString.AppendLine(sLine(0) + "=" + txtDifficulty_AICombatSpeed_Mult_Normal.Text)
+                    newIniText.AppendLine(sLine(0) + "=" + txtDifficulty_AICombatSpeed_Mult_Normal.Text)
                 Case "Difficulty_AICombatSpeed_Mult_Hard"
-                    strDateString.AppendLine(sLine(0) + "=" + txtDifficulty_AICombatSpeed_Mult_Hard.Text)
+                    newIniText.AppendLine(sLine(0) + "=" + txtDifficulty_AICombatSpeed_Mult_Hard.Text)
                 Case "Difficulty_AICombatSpeed_Mult_Expert"
-                    strDateString.AppendLine(sLine(0) + "=" + txtDifficulty_AICombatSpeed_Mult_Expert.Text)
+                    newIniText.AppendLine(sLine(0) + "=" + txtDifficulty_AICombatSpeed_Mult_Expert.Text)
 
                 Case "Difficulty_AIToPlayerDamage_Mult_Easy"
-                    strDateString.AppendLine(sLine(0) + "=" + txtDifficulty_AIToPlayerDamage_Mult_Easy.Text)
+                    newIniText.AppendLine(sLine(0) + "=" + txtDifficulty_AIToPlayerDamage_Mult_Easy.Text)
                 Case "Difficulty_AIToPlayerDamage_Mult_Normal"
-                    strDateString.AppendLine(sLine(0) + "=" + txtDifficulty_AIToPlayerDamage_Mult_Normal.Text)
+                    newIniText.AppendLine(sLine(0) + "=" + txtDifficulty_AIToPlayerDamage_Mult_Normal.Text)
                 Case "Difficulty_AIToPlayerDamage_Mult_Hard"
-                    strDateString.AppendLine(sLine(0) + "=" + txtDifficulty_AIToPlayerDamage_Mult_Hard.Text)
+                    newIniText.AppendLine(sLine(0) + "=" + txtDifficulty_AIToPlayerDamage_Mult_Hard.Text)
                 Case "Difficulty_AIToPlayerDamage_Mult_Expert"
-                    strDateString.AppendLine(sLine(0) + "=" + txtDifficulty_AIToPlayerDamage_Mult_Expert.Text)
+                    newIniText.AppendLine(sLine(0) + "=" + txtDifficulty_AIToPlayerDamage_Mult_Expert.Text)
                 ' Headers, comments, blank lines and unhandled keys are copied unchanged, so the
                 ' file keeps its order and content apart from the edited values.
                 Case Else
-                    strDateString.AppendLine(strIniLine)
+                    newIniText.AppendLine(strIniLine)
             End Select
         Loop
 
@@ -312,7 +312,7 @@ Public Class dlgT3DefaultIni
 
         ' StreamWriter with no encoding argument writes UTF-8 without a byte order mark, whatever
         ' encoding the file was read in.
-        streamWriter.Write(strDateString.ToString)
+        streamWriter.Write(newIniText.ToString)
         streamWriter.Close()
 
         streamWriter = Nothing

@@ -356,19 +356,19 @@ SyncDone:
         If LoggingEnabled Then WriteLog("Get Mission Information...")
         For i As Integer = 0 To TargetList.Count - 1
             If Abort Then Exit For
-            Dim ZipFile As String = TargetList(i).ToString
-            Dim ZipFileName As String = ZipFile.Substring(ZipFile.LastIndexOf("\") + 1)
-            Dim ZipFileDir As String = ZipFile.Substring(0, ZipFile.LastIndexOf("\"))
+            Dim ZipFilePath As String = TargetList(i).ToString
+            Dim ZipFileName As String = ZipFilePath.Substring(ZipFilePath.LastIndexOf("\") + 1)
+            Dim ZipFileDir As String = ZipFilePath.Substring(0, ZipFilePath.LastIndexOf("\"))
 
-            SetMsg(ZipFile)
+            SetMsg(ZipFilePath)
             UpdateProgressBar(i)
 
             Dim Missions As New ArrayList
             Dim Titles As String = ""
             Dim TextFiles As New ArrayList
-            Dim MissionCount As Integer = 0
+            Dim ThiefVersionNumber As Integer = 0
             Dim HasMissionFile As Boolean = False
-            Dim HasCowOnly As Boolean = False
+            Dim HasCowFile As Boolean = False
             Dim HasGamFile As Boolean = False
             Dim FileStatus As String = ""
             Dim MissionTitles As String = ""
@@ -376,7 +376,7 @@ SyncDone:
             Dim zf As ZipFile = Nothing
 
             Try
-                zf = New ZipFile(ZipFile)
+                zf = New ZipFile(ZipFilePath)
             Catch ex As ZipException
                 FileStatus = ex.Message
             Catch ex As FileNotFoundException
@@ -403,8 +403,8 @@ SyncDone:
                         ' special case when user puts 'earth.mis' mission in a zip
                         HasMissionFile = True
                         ' 10 maps to strSS2 below. It also stops .mis probing, because
-                        ' MissionCount is no longer 0.
-                        MissionCount = 10
+                        ' ThiefVersionNumber is no longer 0.
+                        ThiefVersionNumber = 10
                     ElseIf ze.Name.ToUpper.EndsWith(".MIS") Then
                         HasMissionFile = True
                         Missions.Add(ze.Name.ToUpper.Replace("MISS", "").Replace(".MIS", ""))
@@ -412,24 +412,24 @@ SyncDone:
                             Continue For
                         End If
                         ' Only the first non-empty .mis entry is probed; an empty entry leaves
-                        ' MissionCount at 0, so the next one gets probed. A -1 result stops later
-                        ' probes and ends as "Unknown".
-                        If MissionCount = 0 Then
-                            MissionCount = GetFMThiefVersion(zf, ze, ZipFileName, ZipFileDir)
+                        ' ThiefVersionNumber at 0, so the next one gets probed. A -1 result stops
+                        ' later probes and ends as "Unknown".
+                        If ThiefVersionNumber = 0 Then
+                            ThiefVersionNumber = GetFMThiefVersion(zf, ze, ZipFileName, ZipFileDir)
                         End If
-                        If MissionCount < 0 Then Continue For
+                        If ThiefVersionNumber < 0 Then Continue For
                     ElseIf ze.Name.ToUpper.EndsWith(".GAM") Then
                         HasGamFile = True
                     ElseIf ze.Name.ToUpper.EndsWith(".COW") Then
-                        HasCowOnly = True
+                        HasCowFile = True
                     ElseIf ze.Name.ToUpper.EndsWith(".TXT") Or ze.Name.ToUpper.EndsWith(".RTF") Or ze.Name.ToUpper.EndsWith(".WRI") Or ze.Name.ToUpper.EndsWith(".GLML") Then
                         TextFiles.Add(GetTextFromZip(zf, ze))
                     Else
-                        ' A T3 marker only counts while nothing has set MissionCount yet. Once it
-                        ' is 3, later .mis entries are not probed, so entry order in the archive
-                        ' affects the result.
-                        If MissionCount = 0 AndAlso (ze.Name.ToUpper.Contains("/T3/") Or ze.Name.ToUpper.EndsWith(".IBT") Or ze.Name.ToUpper.EndsWith(".CBT")) Then
-                            MissionCount = 3
+                        ' A T3 marker only counts while nothing has set ThiefVersionNumber yet.
+                        ' Once it is 3, later .mis entries are not probed, so entry order in the
+                        ' archive affects the result.
+                        If ThiefVersionNumber = 0 AndAlso (ze.Name.ToUpper.Contains("/T3/") Or ze.Name.ToUpper.EndsWith(".IBT") Or ze.Name.ToUpper.EndsWith(".CBT")) Then
+                            ThiefVersionNumber = 3
                         End If
                     End If
                 Next ze
@@ -455,22 +455,22 @@ SyncDone:
 
             ' When there is no .mis, .cow or .gam and no T3 marker, the row is flagged and its
             ' name and version are cleared.
-            If Not (HasCowOnly Or HasMissionFile Or HasGamFile Or MissionCount = 3) Then
+            If Not (HasCowFile Or HasMissionFile Or HasGamFile Or ThiefVersionNumber = 3) Then
                 ThiefVersion = ""
                 FileStatus = "Not a mission file"
                 MissionTitles = ""
             Else
-                Select Case MissionCount
+                Select Case ThiefVersionNumber
                     Case 1 To 4
-                        ThiefVersion = "T" & MissionCount
+                        ThiefVersion = "T" & ThiefVersionNumber
                     Case 10
                         ThiefVersion = My.Resources.strSS2
                     Case Else
                         ThiefVersion = "Unknown"
                 End Select
-                If HasMissionFile Or MissionCount = 3 Then
+                If HasMissionFile Or ThiefVersionNumber = 3 Then
                     FileStatus = ""
-                ElseIf HasCowOnly Then
+                ElseIf HasCowFile Then
                     FileStatus = "DromEd only mission"
                 Else
                     FileStatus = "Only has .gam file"
@@ -479,11 +479,11 @@ SyncDone:
                 ' FM.ZIP" is kept whole.
                 If MissionTitles = "" Then MissionTitles = ZipFileName.Replace(".zip", "")
             End If
-            ' After a ZipException in GetFMThiefVersion (MissionCount -1) the File Status it wrote
-            ' is kept.
+            ' After a ZipException in GetFMThiefVersion (ThiefVersionNumber -1) the File Status it
+            ' wrote is kept.
             SQLStr = "UPDATE FMFiles SET [Mission Name]='" & Scrub(MissionTitles) & "'," & _
                 "[Thief Version]='" & ThiefVersion & "'," & _
-                "[File Status]=" & IIf(FileStatus <> "", "'" & Scrub(FileStatus) & "'", IIf(MissionCount < 0, "[File Status]", "NULL")) & _
+                "[File Status]=" & IIf(FileStatus <> "", "'" & Scrub(FileStatus) & "'", IIf(ThiefVersionNumber < 0, "[File Status]", "NULL")) & _
                 " WHERE [Filename]='" & Scrub(ZipFileName) & "' AND [Directory]='" & Scrub(ZipFileDir) & "'"
 
             If LoggingEnabled Then WriteLog(SQLStr)
@@ -628,8 +628,7 @@ SyncDone:
     End Function
 
     Private Function GetFMAttribute(ByVal Line As String) As String
-        Dim sAttribute As String = Line.Substring(Line.IndexOf(":") + 1).Trim
-        Return sAttribute
+        Return Line.Substring(Line.IndexOf(":") + 1).Trim
     End Function
 
 #End Region
@@ -769,11 +768,11 @@ goMission:
             If Abort Then Exit While
             ' Get the first Gold, Version 1 or Version 2
             Dim ArrayListStartTags As New ArrayList
-            Dim vSTG As Integer = sSource.IndexOf("<TD>1</TD>", i_start)
-            Dim vSTGGD As Integer = sSource.IndexOf("<TD>G</TD>", i_start)
+            Dim vST1 As Integer = sSource.IndexOf("<TD>1</TD>", i_start)
+            Dim vSTG As Integer = sSource.IndexOf("<TD>G</TD>", i_start)
             Dim vST2 As Integer = sSource.IndexOf("<TD>2</TD>", i_start)
+            If vST1 > 0 Then ArrayListStartTags.Add(vST1)
             If vSTG > 0 Then ArrayListStartTags.Add(vSTG)
-            If vSTGGD > 0 Then ArrayListStartTags.Add(vSTGGD)
             If vST2 > 0 Then ArrayListStartTags.Add(vST2)
             ArrayListStartTags.Sort()
             ' Takes the earliest of the three version cells; +4 puts i_start on the version
@@ -782,8 +781,8 @@ goMission:
             UpdateProgressBar(i_start)
 
             ' Get Thief Version
-            Dim svthief_version As Object = "T" & sSource.Substring(i_start, 1)
-            If svthief_version = "TG" Then svthief_version = My.Resources.strT1
+            svType = "T" & sSource.Substring(i_start, 1)
+            If svType = "TG" Then svType = My.Resources.strT1
 
             ' Get Download URL
             i_start = sSource.IndexOf("<A HREF=""", i_start) + 9
@@ -814,7 +813,7 @@ goMission:
                 "[FileSize (MB)],[Thief Version],[Download URL],[Web Site],[Last Updated]) " & _
                 "VALUES ('" & Scrub(sMissionName) & "','" & Scrub(sAuthor) & "','" & _
                 ParseDateString(sDate.Trim) & "','" & _
-                Double.Parse(sFileSize) & "','" & svthief_version & "','" & Scrub(sDownloadURL) & "','Keep Of Metal And Gold" & _
+                Double.Parse(sFileSize) & "','" & svType & "','" & Scrub(sDownloadURL) & "','Keep Of Metal And Gold" & _
                 "','" & Now.ToShortDateString & "')"
             MDBNonquery(InsertStr)
 
@@ -984,21 +983,21 @@ goMission:
     ''' DirectoryInfo.
     ''' </summary>
     Private Sub ExtractGameZipFile(ByVal zipFileNameAndTargetDirArrayList As ArrayList)
-        ' ByVal zipFile As String, ByVal targetDir As String)
+        ' ByVal zipFilePath As String, ByVal targetDir As String)
 
-        Dim zipFile As String = zipFileNameAndTargetDirArrayList(0)
+        Dim zipFilePath As String = zipFileNameAndTargetDirArrayList(0)
         Dim installDir As String = zipFileNameAndTargetDirArrayList(1)
         Dim sourceGameDir As DirectoryInfo = zipFileNameAndTargetDirArrayList(2)
 
-        If LoggingEnabled Then WriteLog("Installing Mission: " & New FileInfo(zipFile).Name)
+        If LoggingEnabled Then WriteLog("Installing Mission: " & New FileInfo(zipFilePath).Name)
 
-        SetTitle("Installing Mission: " & New FileInfo(zipFile).Name)
+        SetTitle("Installing Mission: " & New FileInfo(zipFilePath).Name)
         SetMsg("")
         UpdateProgressBar(0)
 
         Dim zf As ZipFile = Nothing
         Try
-            zf = New ZipFile(zipFile)
+            zf = New ZipFile(zipFilePath)
         Catch excp As Exception
             MsgBox(excp.Message, MsgBoxStyle.Critical)
             CloseForm()
@@ -1099,7 +1098,7 @@ NextFile:
 
         CheckGameSetup(installDir)
 
-        Dim fiZip As New FileInfo(zipFile)
+        Dim fiZip As New FileInfo(zipFilePath)
 
         ' Saves are looked up by the lower-cased zip name with .zip turned into .saves.zip, so
         ' "MyFM.zip" gives "myfm.saves.zip". They are restored after CheckGameSetup has renumbered

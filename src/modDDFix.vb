@@ -15,12 +15,12 @@ Module modDDFix
         targetGameDir = file.Directory.FullName
 
         If IO.File.Exists(targetGameDir & "\ddfix.dll") Then
-            Dim Replace As Boolean = (MsgBox("The ddfix.dll already exists. Do you want to replace it?", MsgBoxStyle.Question Or MsgBoxStyle.YesNo) = MsgBoxResult.No)
-            If Replace = True Then Exit Sub
+            Dim keepExisting As Boolean = (MsgBox("The ddfix.dll already exists. Do you want to replace it?", MsgBoxStyle.Question Or MsgBoxStyle.YesNo) = MsgBoxResult.No)
+            If keepExisting = True Then Exit Sub
         End If
 
-        Dim proceed As Boolean = (MsgBox("This will modify the " & gameCode & " game directory. Backups will be made of changed files. Do you wish to continue?", MsgBoxStyle.Question Or MsgBoxStyle.YesNo) = MsgBoxResult.No)
-        If proceed = True Then Exit Sub
+        Dim cancelled As Boolean = (MsgBox("This will modify the " & gameCode & " game directory. Backups will be made of changed files. Do you wish to continue?", MsgBoxStyle.Question Or MsgBoxStyle.YesNo) = MsgBoxResult.No)
+        If cancelled = True Then Exit Sub
 
         If Not (IO.File.Exists(file.FullName & ".bak")) Then file.MoveTo(file.FullName & ".bak")
         If (IO.File.Exists(targetGameDir & "\ddfix.dll") And Not IO.File.Exists(targetGameDir & "\ddfix.dll.bak")) Then
@@ -55,15 +55,15 @@ Module modDDFix
         Dim useFullScreenMenu As Boolean = scrMenu = DialogResult.Yes
 
         Dim newCfgFile As String = ""
-        Dim oldCfgFile As String = ""
+        Dim cfgLine As String = ""
         Dim rdr As IO.StreamReader = New IO.StreamReader(targetGameDir & "\ddfix.ini")
         Do While (Not rdr.EndOfStream)
-            oldCfgFile = rdr.ReadLine()
-            If (oldCfgFile.StartsWith(";MenuScreenAspect=") Or oldCfgFile.StartsWith("MenuScreenAspect=")) Then
+            cfgLine = rdr.ReadLine()
+            If (cfgLine.StartsWith(";MenuScreenAspect=") Or cfgLine.StartsWith("MenuScreenAspect=")) Then
                 If (Not useFullScreenMenu) Then newCfgFile &= ";MenuScreenAspect=1.33333" & vbCrLf
                 If (useFullScreenMenu) Then newCfgFile &= "MenuScreenAspect=0" & vbCrLf
             Else
-                newCfgFile &= oldCfgFile & vbCrLf
+                newCfgFile &= cfgLine & vbCrLf
             End If
         Loop
         rdr.Close()
@@ -95,14 +95,14 @@ Module modDDFix
         res(1) = Trim(res(1))
 
         Dim newCfgFile As String = ""
-        Dim oldCfgFile As String = ""
+        Dim cfgLine As String = ""
         Dim rdr As IO.StreamReader = New IO.StreamReader(targetGameDir & "\cam.cfg")
         Do While (Not rdr.EndOfStream)
-            oldCfgFile = rdr.ReadLine()
-            If (oldCfgFile.StartsWith("game_screen_size")) Then
+            cfgLine = rdr.ReadLine()
+            If (cfgLine.StartsWith("game_screen_size")) Then
                 newCfgFile &= "game_screen_size " & res(0) & " " & res(1) & vbCrLf
             Else
-                newCfgFile &= oldCfgFile & vbCrLf
+                newCfgFile &= cfgLine & vbCrLf
             End If
         Loop
         rdr.Close()

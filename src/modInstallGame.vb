@@ -2,7 +2,7 @@ Imports System.IO
 
 Module modInstallGame
 
-    Private al As ArrayList
+    Private alLanguages As ArrayList
     Private alDirsToDelete As ArrayList
     Private chosenLanguage As String = ""
 
@@ -12,26 +12,26 @@ Module modInstallGame
         'TargetGameDir is where it will be installed
         'GameDir is the full path to the game's executable
 
-        Dim fmDir As DirectoryInfo = New FileInfo(GameDir).Directory
-        If GameDir.ToLower.EndsWith("t3.exe") Then fmDir = fmDir.Parent 'for T3
-        Return New frmLongRunningProcess(Thief_Fan_Mission_Manager.frmLongRunningProcess.Proc.UnzipMissionFile, New ArrayList(New Object() {FMFullPath, targetGameDir, fmDir}))
+        Dim sourceGameDir As DirectoryInfo = New FileInfo(GameDir).Directory
+        If GameDir.ToLower.EndsWith("t3.exe") Then sourceGameDir = sourceGameDir.Parent 'for T3
+        Return New frmLongRunningProcess(frmLongRunningProcess.Proc.UnzipMissionFile, New ArrayList(New Object() {FMFullPath, targetGameDir, sourceGameDir}))
 
     End Function
 
     Public Sub CheckForAlternateLanguages(ByVal targetGameDir As String)
 
         If modGlobals.Languages Is Nothing OrElse modGlobals.Languages.Length < 1 Then Exit Sub
-        al = New ArrayList
+        alLanguages = New ArrayList
         alDirsToDelete = New ArrayList
         Dim di As DirectoryInfo = New DirectoryInfo(targetGameDir)
 
         'Check sub-directories for a language directory/zip
         CheckSubDirs(di)
 
-        If al.Count < 1 Then Exit Sub
+        If alLanguages.Count < 1 Then Exit Sub
 
         'Choose which language if more than one is available
-        Dim L As dlgLanguages = New dlgLanguages(al)
+        Dim L As dlgLanguages = New dlgLanguages(alLanguages)
         L.StartPosition = FormStartPosition.CenterScreen
         L.ShowDialog()
 
@@ -46,7 +46,7 @@ Module modInstallGame
             Dim workName As String = workDir.Name.ToLower
             If Array.IndexOf(Languages, workName) >= 0 Then
                 alDirsToDelete.Add(workDir.FullName)
-                If Not al.Contains(workName) Then al.Add(workName)
+                If Not alLanguages.Contains(workName) Then alLanguages.Add(workName)
             End If
             CheckSubDirs(workDir)
         Next
@@ -54,7 +54,7 @@ Module modInstallGame
         For Each workFile In di.GetFiles("*.zip", SearchOption.TopDirectoryOnly)
             Dim workName As String = workFile.Name.Replace(workFile.Extension, "").ToLower
             If Array.IndexOf(Languages, workName) >= 0 Then
-                If Not al.Contains(workName) Then al.Add(workName)
+                If Not alLanguages.Contains(workName) Then alLanguages.Add(workName)
             End If
         Next
     End Sub
