@@ -7,7 +7,6 @@ Imports Microsoft
 Imports Microsoft.Win32
 Imports ICSharpCode.SharpZipLib.Tar
 Imports Thief_Fan_Mission_Manager.modGlobals
-Imports Thief_Fan_Mission_Manager.modIGO
 Imports DevIL
 Imports System.Management
 Imports System.Threading
@@ -190,7 +189,7 @@ Partial Public Class Form1
             MsgBox("The ""Languages.txt"" file is missing. Alternate languages will not be loaded.", MsgBoxStyle.Exclamation)
             Exit Sub
         End If
-        Dim al As New ArrayList
+        Dim alLanguages As New ArrayList
         Dim SR As New StreamReader(strPth)
         Dim line As String
         While Not SR.EndOfStream
@@ -201,12 +200,12 @@ Partial Public Class Form1
             If line.StartsWith("!") Then
                 Continue While
             End If
-            If line.Split(CType("=", Char))(0) = "language" Then _
-                al.Add(line.Split(CType("=", Char))(1))
+            If line.Split("="c)(0) = "language" Then _
+                alLanguages.Add(line.Split("="c)(1))
         End While
         SR.Close()
         SR = Nothing
-        Languages = al.ToArray(GetType(String))
+        Languages = alLanguages.ToArray(GetType(String))
     End Sub
 
     Private Sub EnableMenuItems()

@@ -416,7 +416,7 @@ Partial Public Class Form1
 								End Select
 							Case "TimesPlayed"
 								' An empty TimesPlayed is shown as "0".
-								If tmpAry(1) = "" Then tmpAry(1) = CStr(0)
+								If tmpAry(1) = "" Then tmpAry(1) = "0"
 								DataGridView3.Rows(DataGridView3.RowCount - 1).Cells("colTimesPlayed").Value = tmpAry(1)
 						End Select
 					Loop

@@ -365,7 +365,7 @@ NewIteration:
         If New Version(webversion) <= New Version(ver) Then
             MsgBox("You have the latest version.", MsgBoxStyle.Information)
         Else
-            If MsgBox("There is a new version available. Do you wish to go to the web site?", CType(MsgBoxStyle.Exclamation + MsgBoxStyle.YesNo, MsgBoxStyle)) = MsgBoxResult.Yes Then
+            If MsgBox("There is a new version available. Do you wish to go to the web site?", MsgBoxStyle.Exclamation + MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                 WebBrowser1.Navigate(findurl)
                 TabControl1.SelectedIndex = 1
                 TabControl1_SelectedIndexChanged(Nothing, Nothing)

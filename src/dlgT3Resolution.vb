@@ -31,7 +31,7 @@ Public Class dlgT3Resolution
     ''' "1024 x 768" as the 8 bytes that stand for it in the file.
     ''' </summary>
     Private Function ResolutionBytes(ByVal strResolution As String) As Byte()
-        Dim res() As String = strResolution.Split(CChar("x"))
+        Dim res() As String = strResolution.Split("x"c)
         Dim pair As New List(Of Byte)(BitConverter.GetBytes(CInt(Trim(res(0)))))
         pair.AddRange(BitConverter.GetBytes(CInt(Trim(res(1)))))
         Return pair.ToArray

@@ -280,7 +280,7 @@ Public Class frmLongRunningProcess
                 Else
                     ' Size is bytes / 1024 / 1000, rounded to two places; 2,048,000 bytes gives
                     ' 2.0.
-                    str = "INSERT INTO FMFiles (Filename,[FileSize (MB)],Directory) VALUES ('" & Scrub(fileInfo.Name) & "','" & Double.Parse(Math.Round(fileInfo.Length / 1024 / 1000, 2)) & "','" & Scrub(s) & "')"
+                    str = "INSERT INTO FMFiles (Filename,[FileSize (MB)],Directory) VALUES ('" & Scrub(fileInfo.Name) & "','" & Math.Round(fileInfo.Length / 1024 / 1000, 2) & "','" & Scrub(s) & "')"
                     If LoggingEnabled Then WriteLog(str)
 
                     MDBNonquery(str)
@@ -436,7 +436,7 @@ SyncDone:
                 zf.Close()
                 MissionTitles = GetMissionTitles(Missions, Titles)
                 Dim FMInfo As String = GetFMInfo(TextFiles)
-                Dim words() As String = FMInfo.Split(CChar("|"))
+                Dim words() As String = FMInfo.Split("|"c)
                 ' FMInfo is "Mission Name|value|" repeated, so names sit at even indexes and the
                 ' trailing "|" leaves one empty element that matches nothing. A value containing
                 ' "|" shifts the pairs. Only the first Mission Name is used, and only when
@@ -512,7 +512,7 @@ SyncDone:
         Dim sr As New StringReader(Titles)
         ' Peek returns -1 at the end, and a line starting with a NUL character also ends the loop.
         While sr.Peek > 0
-            Dim words As String() = sr.ReadLine.Split(CChar(":"))
+            Dim words As String() = sr.ReadLine.Split(":"c)
             For i As Integer = 0 To Missions.Count - 1
                 If words(0).ToUpper = "TITLE_" & Missions(i).ToString Then
                     Dim Title As String = words(1).Replace(Chr(34), "").Replace(Chr(96), "'").Trim
@@ -524,7 +524,7 @@ SyncDone:
             Next i
         End While
         sr.Close()
-        Return MissionTitles.TrimEnd(CChar(";")).Replace(";", "; ")
+        Return MissionTitles.TrimEnd(";"c).Replace(";", "; ")
     End Function
 
     ''' <summary>
@@ -939,7 +939,7 @@ goMission:
             UpdateProgressBar(i_start)
             ' The HREF may be quoted or not; the value runs to ">" and surrounding quotes are
             ' trimmed.
-            sDownloadURL = "http://www.shadowdarkkeep.com/" & sSource.Substring(i_start, sSource.IndexOf(">", i_start) - i_start).Trim(CChar(""""))
+            sDownloadURL = "http://www.shadowdarkkeep.com/" & sSource.Substring(i_start, sSource.IndexOf(">", i_start) - i_start).Trim(""""c)
             ' Get Mission Name
             i_start = sSource.IndexOf(">", i_start) + 1
             sMissionName = sSource.Substring(i_start, sSource.IndexOf("</", i_start) - i_start)
@@ -1071,7 +1071,7 @@ goMission:
                     ' check to see if we should exclude it because Extension is at the beginning or end of
                     ' a file name
                     For Each s As String In BeginEndExcludeFile
-                        Dim sa() As String = s.Split(CChar("|"))
+                        Dim sa() As String = s.Split("|"c)
                         ' Example: with "miss|.osm", miss12.osm is skipped, while light.osm is
                         ' still linked.
                         If fileInfo.Name.ToLower.StartsWith(sa(0)) And fileInfo.Extension.ToLower = sa(1) Then

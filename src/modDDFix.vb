@@ -90,7 +90,7 @@ Module modDDFix
         Dim chosenResolution As DialogResult = d.ShowDialog
         If chosenResolution <> DialogResult.OK Then Exit Sub
         Dim xres As String = d.SelectedResolution
-        Dim res() As String = xres.Split(CChar("x"))
+        Dim res() As String = xres.Split("x"c)
         res(0) = Trim(res(0))
         res(1) = Trim(res(1))
 

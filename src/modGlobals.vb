@@ -188,7 +188,7 @@ Module modGlobals
     End Sub
 
     Public Sub WriteLog(ByVal msg As String)
-        Dim sw As StreamWriter = New StreamWriter(Application.StartupPath.TrimEnd(CChar("\")) & "\TFFM Debug Log.txt", True)
+        Dim sw As StreamWriter = New StreamWriter(Application.StartupPath.TrimEnd("\"c) & "\TFFM Debug Log.txt", True)
         sw.WriteLine(Now.ToShortDateString & " " & Now.ToShortTimeString & " - " & msg)
         sw.Close()
     End Sub

@@ -41,7 +41,7 @@ Module modT1T2Optimize
             Dim strarr() As String
             Dim sr As StreamReader = New StreamReader(T1T2GameDir & "\install.cfg")
             Do While Not sr.EndOfStream
-                strarr = sr.ReadLine.Split(CChar(" "))
+                strarr = sr.ReadLine.Split(" "c)
                 Select Case strarr(0)
                     Case "install_path"
                         cfgStr &= strarr(0) & " .\" & vbCrLf
