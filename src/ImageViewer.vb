@@ -94,7 +94,7 @@ Public Class ImageViewer
 
         ' Create cuts a file of the same name from another folder of the archive to the new length.
         Dim ExtractingFileStream As New FileStream(TargetPath, FileMode.Create, FileAccess.Write)
-        Dim FileStream As IO.Stream = zf.GetInputStream(ze)
+        Dim ZipEntryStream As IO.Stream = zf.GetInputStream(ze)
 
         ' VB array bounds are upper indexes, so this allocates 1025 bytes.
         data = New Byte(1024) {}
@@ -106,14 +106,14 @@ Public Class ImageViewer
             ' returns the length actually read if we want to check that the
             ' read was successful.  If we are at the end of the file it will
             ' simply read 0.
-            SizeRead = FileStream.Read(data, 0, data.Length)
+            SizeRead = ZipEntryStream.Read(data, 0, data.Length)
 
             ' Read returns 0 only at the end of the entry; shorter reads just loop again.
             If SizeRead = 0 Then Exit Do
             ExtractingFileStream.Write(data, 0, SizeRead)
         Loop
 
-        FileStream.Close()
+        ZipEntryStream.Close()
         ExtractingFileStream.Close()
     End Sub
 
@@ -182,7 +182,7 @@ Public Class ImageViewer
 
         For i As Integer = 0 To lstImages.SelectedItems.Count - 1
             If File.Exists(LocationToDumpIn & lstImages.SelectedItems(i).ToString) Then
-                Select Case MsgBox(LocationToDumpIn & lstImages.SelectedItems(i).ToString & " already exists. Overwrite it?", MsgBoxStyle.Question Or MsgBoxStyle.OkCancel Or MsgBoxStyle.AbortRetryIgnore)
+                Select Case MsgBox(LocationToDumpIn & lstImages.SelectedItems(i).ToString & " already exists. Overwrite it?", MsgBoxStyle.Question Or MsgBoxStyle.YesNoCancel)
                     Case MsgBoxResult.No
                         NumImagesCopied -= 1
                         Continue For

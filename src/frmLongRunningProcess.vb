@@ -515,7 +515,7 @@ SyncDone:
             Dim words As String() = sr.ReadLine.Split(":"c)
             For i As Integer = 0 To Missions.Count - 1
                 If words(0).ToUpper = "TITLE_" & Missions(i).ToString Then
-                    Dim Title As String = words(1).Replace(Chr(34), "").Replace(Chr(96), "'").Trim
+                    Dim Title As String = words(1).Replace(ControlChars.Quote, "").Replace(Chr(96), "'").Trim
                     ' The duplicate check is by substring, so a title contained in an earlier one
                     ' is dropped too.
                     If Not MissionTitles.Contains(Title) Then MissionTitles &= Title & ";"

@@ -50,7 +50,7 @@ Module modDDFix
             Exit Sub
         End If
 
-        Dim scrMenu As DialogResult = MsgBox("Full Screen Menu for " & gameCode & "?", MsgBoxStyle.Question Or MsgBoxStyle.OkCancel Or MsgBoxStyle.AbortRetryIgnore)
+        Dim scrMenu As DialogResult = MsgBox("Full Screen Menu for " & gameCode & "?", MsgBoxStyle.Question Or MsgBoxStyle.YesNoCancel)
         If scrMenu = DialogResult.Cancel Then Exit Sub
         Dim useFullScreenMenu As Boolean = scrMenu = DialogResult.Yes
 
